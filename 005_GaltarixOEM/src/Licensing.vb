@@ -397,7 +397,7 @@ Public Class Licensing
                 Case clsLicenceData50.eLicType.Full
                     m_LicenseType = m_oResMgr.GetString("Permanent")
                 Case clsLicenceData50.eLicType.None
-                    m_LicenseType = m_oResMgr.GetString("No lic")
+                    m_LicenseType = m_oResMgr.GetString("No Lic")
             End Select
         End Sub
 
