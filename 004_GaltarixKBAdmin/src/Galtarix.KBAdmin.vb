@@ -31,7 +31,6 @@ Partial Public Class frmMain
 
 #Region "Declarations"
 
-    Private WithEvents m_IDocViewer As Galtarix.Shared.IDocViewer
 
 
 #End Region
@@ -291,7 +290,7 @@ Partial Public Class frmMain
         Dim oDocNode As Galtarix.Cascade.Project.CscDocNode = m_IDocFolder.GetCurrentDocNode
 
         EditResult = m_oEditDlg.StartEditDocument(m_oProject, False, oXDC, bAllowDelete, _
-        Me, "Training", dlgEditDocument.eEditMode.EditMode, eDocumentType.DocTypeInvoice, eDocumentSource.DocSourceExtraction, _
+        Me, "Training", dlgEditDocument.eEditMode.EditMode, Galtarix.ProjectExtension.eDocumentType.DocTypeInvoice, Galtarix.ProjectExtension.eDocumentSource.DocSourceExtraction, _
         bEnablePrevious, bEnableNext, False, _
         m_oProject.ClassByName(sINVOICE_BASECLASS), True)
         ' After every edit the dialog is disposed and a fresh one is created next time.
@@ -525,7 +524,7 @@ Partial Public Class frmMain
         ' In this path m_oEditDlg is not disposed after editing, so the next edit from either
         ' control reuses the same dialog.
         EditResult = m_oEditDlg.StartEditDocument(m_oProject, False, oXDC, True, _
-        Me, "Knowledge", dlgEditDocument.eEditMode.EditKnowledgeMode, eDocumentType.DocTypeInvoice, eDocumentSource.DocSourceExtraction, _
+        Me, "Knowledge", dlgEditDocument.eEditMode.EditKnowledgeMode, Galtarix.ProjectExtension.eDocumentType.DocTypeInvoice, Galtarix.ProjectExtension.eDocumentSource.DocSourceExtraction, _
         bEnablePrevious, bEnableNext, False, m_oExtrTrainClass, True)
     End Sub
 #End Region
@@ -607,7 +606,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub InternalShowHelp()
-        ShowHelp(0, 1, Assembly.GetExecutingAssembly, _
+        Galtarix.Licensing.modHelp.ShowHelp(0, 1, Assembly.GetExecutingAssembly, _
             MsgBoxTitle, PrivateFolder)
     End Sub
 

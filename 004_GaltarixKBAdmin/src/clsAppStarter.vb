@@ -41,7 +41,7 @@ Public Class clsAppStarter
 
             ' Folder of the running assembly, without the trailing backslash. The product library
             ' and the resources are looked up there.
-            sPath = sAppPath.Substring(0, sAppPath.LastIndexOf("\"c))
+            sPath = Path.GetDirectoryName(sAppPath)
 
             ' Checked before any OEM object is created, so a missing library is reported by name
             ' and folder.

@@ -527,15 +527,15 @@ Public Class ctlDocTrainingExBarCtrl
         lvwSelFolder.Sort()
     End Sub
 
-    Public Function GetCurrentDocIndex() As Integer
+    Public Function GetCurrentDocIndex() As Integer Implements Galtarix.ProjectExtension.IDocFolder.GetCurrentDocIndex
         Return m_DocIndex
     End Function
 
-    Public Function GetDocCount() As Integer
+    Public Function GetDocCount() As Integer Implements Galtarix.ProjectExtension.IDocFolder.GetDocCount
         Return m_DocCount
     End Function
 
-    Public Sub GotoNextDoc()
+    Public Sub GotoNextDoc() Implements Galtarix.ProjectExtension.IDocFolder.GotoNextDoc
         If m_DocIndex < (m_DocCount - 1) Then
             Dim oItem As ListViewItem
             m_DocIndex += 1
@@ -547,7 +547,7 @@ Public Class ctlDocTrainingExBarCtrl
         End If
     End Sub
 
-    Public Sub GotoPrevDoc()
+    Public Sub GotoPrevDoc() Implements Galtarix.ProjectExtension.IDocFolder.GotoPrevDoc
         If m_DocIndex > 0 Then
             Dim oItem As ListViewItem
             m_DocIndex -= 1
@@ -557,7 +557,7 @@ Public Class ctlDocTrainingExBarCtrl
         End If
     End Sub
 
-    Public Function GetCurrentXDocFilename() As String
+    Public Function GetCurrentXDocFilename() As String Implements Galtarix.ProjectExtension.IDocFolder.GetCurrentXDocFilename
         Dim oItem As ListViewItem
         Dim sFilename As String = ""
 

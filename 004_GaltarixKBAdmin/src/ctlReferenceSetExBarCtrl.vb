@@ -344,7 +344,7 @@ Public Class ctlReferenceSetExBarCtrl
         Return (m_DocCount)
     End Function
 
-    Public Sub GotoNextDoc()
+    Public Sub GotoNextDoc() Implements IDocFolder.GotoNextDoc
         If (m_DocIndex < (m_DocCount - 1)) Then
             m_DocIndex = m_DocIndex + 1
             If m_DocIndex > Me.lvwSelFolder.Items.Count - 1 Then Exit Sub
@@ -371,7 +371,7 @@ Public Class ctlReferenceSetExBarCtrl
         End If
     End Sub
 
-    Public Sub GotoPrevDoc()
+    Public Sub GotoPrevDoc() Implements IDocFolder.GotoPrevDoc
         If (m_DocIndex > 0) Then
             m_DocIndex = m_DocIndex - 1
             If m_DocIndex < 0 Then Exit Sub
@@ -380,7 +380,7 @@ Public Class ctlReferenceSetExBarCtrl
         End If
     End Sub
 
-    Public Function GetCurrentXDocFilename() As String
+    Public Function GetCurrentXDocFilename() As String Implements IDocFolder.GetCurrentXDocFilename
         Dim lvitem As System.Windows.Forms.ListViewItem
         Dim DocData As clsRefDocument
         Dim sFilename As String = ""

@@ -130,7 +130,7 @@ Public Class dlgReferenceSettings
 
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
 
-        Galtarix.Shared.modHelp.ShowHelp(0, lCONTEXTID, System.Reflection.Assembly.GetExecutingAssembly(), m_IOEM.MsgBoxTitle, m_sPrivateFolder)
+        Galtarix.Licensing.modHelp.ShowHelp(0, lCONTEXTID, System.Reflection.Assembly.GetExecutingAssembly(), m_IOEM.MsgBoxTitle, m_sPrivateFolder)
 
     End Sub
 

@@ -70,7 +70,7 @@ Public Class dlgSelectForExtractionTraining
     End Sub
 
     Private Sub InternalShowHelp()
-        Galtarix.Shared.modHelp.ShowHelp(0, nCONTEXTID, System.Reflection.Assembly.GetEntryAssembly(), ProjectExtension.modMain.oIApplication.MsgBoxTitle, ProjectExtension.modMain.oIApplication.PrivateFolder)
+        Galtarix.Licensing.modHelp.ShowHelp(0, nCONTEXTID, System.Reflection.Assembly.GetEntryAssembly(), ProjectExtension.modMain.oIApplication.MsgBoxTitle, ProjectExtension.modMain.oIApplication.PrivateFolder)
     End Sub
 
     Private Sub cmbClasses_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbClasses.SelectedValueChanged

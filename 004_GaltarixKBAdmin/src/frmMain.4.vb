@@ -41,7 +41,6 @@ Partial Public Class frmMain
 
 #Region "Member variables"
 
-    Private WithEvents m_IDocViewer As Galtarix.Shared.IDocViewer
 
 #End Region
 

@@ -788,7 +788,6 @@ Partial Public Class frmMain
 
 #Region " Viewer control "
 
-    Private WithEvents m_IDocViewer As Galtarix.Shared.IDocViewer
 
 #End Region 'Viewer control
 

@@ -124,7 +124,7 @@ Partial Public Class frmMain
         Me.BackColor = Color.Transparent
 
         ' cache the IApplication interface
-        modMain.oIApplication = CType(Me, IApplication)
+        Galtarix.ProjectExtension.modMain.oIApplication = CType(Me, IApplication)
 
     End Sub
 

@@ -81,6 +81,7 @@ Public Class clsLicenceData50
         Demo = 1
         Eval = 2
         Full = 3
+        Run = 4
     End Enum
     ''' <summary>
     ''' Stays None (0) until the caller sets it.
