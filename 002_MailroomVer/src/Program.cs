@@ -1,0 +1,8 @@
+namespace MailroomVer
+{
+    static class Program
+    {
+        [System.STAThread]
+        static void Main() => MailroomVer.Main.Run();
+    }
+}
