@@ -48,7 +48,6 @@ Public Class clsLicenseProvider
             'we only set it to Nothing?
             oLicClient = Nothing
         End If
-        IsLicenseIDAvailableSAL = ID <> 0
     End Function
 
     Public Function IsLicenseIDAvailableAC(ByVal ID As Integer, ByVal bRetry As Boolean) As Boolean
@@ -116,7 +115,7 @@ Public Class clsLicenseProvider
                 lic.Eval_Invoice = bNotExpired
                 lic.ArabicOCR = bNotExpired
                 lic.KTMForForms = False
-                lic.LicType = Galtarix.OEM.clsLicenceData50.eLicType.eLicDemo
+                lic.LicType = Galtarix.OEM.clsLicenceData50.eLicType.Demo
                 ' The return value is ignored, so Expires takes whatever string the client leaves
                 ' in the argument, even on failure.
                 oLicClient.GetLicenseExpiration(lic.Expires)
@@ -201,7 +200,7 @@ Public Class clsLicenseProvider
                 lic.WebModule_Validation = oWebModule
                 lic.WebModule_Verification = oWebModule
                 lic.KTMForForms = oKTMForForms
-                lic.LicType = Galtarix.OEM.clsLicenceData50.eLicType.eLicNormal
+                lic.LicType = Galtarix.OEM.clsLicenceData50.eLicType.Full
             End If
         Catch ex As Exception
             MsgBox(String.Format(m_oResMgr.GetString("lic"), ex.Message), MsgBoxStyle.Exclamation, MsgBoxTitle)

@@ -119,10 +119,9 @@ Public Module modHelp
         Dim sHelpFileName As String
 
         sPath = oExecutingAssembly.Location
-        ' An empty Location has no backslash, so Substring(0, -1) throws
-        ' ArgumentOutOfRangeException. "C:\Apps\Tool.dll" gives "C:\Apps" and "Tool.dll".
-        sDirectory = sPath.Substring(0, sPath.LastIndexOf("\"))
-        sFileName = sPath.Substring(sPath.LastIndexOf("\") + 1)
+        ' An empty Location throws ArgumentException. "C:\Apps\Tool.dll" gives "C:\Apps" and "Tool.dll".
+        sDirectory = Path.GetDirectoryName(sPath)
+        sFileName = Path.GetFileName(sPath)
         sHelpFileName = HelpFileName(sFileName)
 
         'Get the current culture and remove any country code.

@@ -34,7 +34,7 @@ Public Class OEMTests
 
     <Fact>
     Public Sub SetLicenseThenIsExpired()
-        Dim oLic As New Licensing(Licensing.eApplicationType.Configuration, "Title")
+        Dim oLic As New OEM.Licensing(OEM.Licensing.eApplicationType.Configuration, "Title")
         Assert.True(oLic.IsExpired(True))   ' nothing set yet
 
         Dim oData As New clsLicenceData50()
