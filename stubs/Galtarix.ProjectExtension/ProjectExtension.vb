@@ -1,0 +1,146 @@
+' Stand-in for the maker's project-extension library (Galtarix.ProjectExtension): the interfaces an
+' application offers it, project helpers and the knowledge-base dialogs, with the members the parts
+' call. Not the maker's library.
+Imports Galtarix.Cascade.InvoiceLoc
+
+''' <summary>
+''' What the hosting application offers the library's dialogs.
+''' </summary>
+Public Interface IApplication
+    Property ProjectFilename() As String
+    ReadOnly Property MsgBoxTitle() As String
+    ReadOnly Property PrivateFolder() As String
+    ReadOnly Property RegRoot() As String
+    Sub OnDisplayLicense()
+    Sub OnInsertLicense()
+    Sub OnGenerateLicense()
+    Sub SetDisplayMode(ByVal eDisplayMode As eDisplayMode)
+End Interface
+
+''' <summary>
+''' What the hosting application does for the library's training views.
+''' </summary>
+Public Interface ITrainingDialog
+    Sub ExtractDocument(ByVal XDoc As Galtarix.Cascade.Project.CscXDocument, ByVal oProject As CscProject, ByRef sExtractionClassName As String)
+    Sub ShowLocatorDialog(ByVal TableModelName As String, ByVal FieldDefName As String, ByVal LocatorName As String)
+End Interface
+
+''' <summary>
+''' A list of documents the main window steps through.
+''' </summary>
+Public Interface IDocFolder
+    Event CurrentDocumentChanged(ByVal DocIndex As Integer, ByVal bPrevEnabled As Boolean, ByVal bNextEnabled As Boolean)
+    Function GetCurrentDocNode() As CscDocNode
+    Function GetCurrentDocIndex() As Integer
+    Function GetDocCount() As Integer
+    Function GetCurrentXDocFilename() As String
+    Sub GotoNextDoc()
+    Sub GotoPrevDoc()
+End Interface
+
+Public Enum eDocumentType
+    DocTypeInvoice = 0
+End Enum
+
+''' <summary>
+''' Where a document comes from; the values are those of the applications' own lists.
+''' </summary>
+Public Enum eDocumentSource
+    DocSourceExtraction = 2
+    eReferenceSet = 3
+End Enum
+
+''' <summary>
+''' Where field values come from; the callers name the same source in two ways.
+''' </summary>
+Public Enum eFieldSource
+    fsXDoc = 0
+    FieldSourceXDoc = 0
+End Enum
+
+''' <summary>
+''' A document's fields, with where they come from.
+''' </summary>
+Public Class XDocFields
+    Public ReadOnly Property XDocFields() As CscXDocFields
+    Public ReadOnly Property Source() As eFieldSource
+
+    Public Sub New(ByVal oFields As CscXDocFields, ByVal eSource As eFieldSource)
+        XDocFields = oFields
+        Source = eSource
+    End Sub
+End Class
+
+Public Module modMain
+    Public oIApplication As IApplication
+
+    Public Const ProjectFileFilter As String = "Project files (*.fpr)|*.fpr|All files (*.*)|*.*"
+
+    Public Function IsProjectReadOnly(ByVal oProject As CscProject) As Boolean
+        Return oProject.ReadOnly
+    End Function
+End Module
+
+Public Module modInvoiceTraining
+    Public Function CheckFieldsOfClass(ByVal oXDoc As CscXDocument, ByVal oClass As CscClass) As Boolean
+        Throw New NotImplementedException()
+    End Function
+
+    Public Sub StartBatchTraining(ByVal oClass As CscClass)
+        Throw New NotImplementedException()
+    End Sub
+
+    Public Sub TrainBatchDocument(ByVal oXDoc As CscXDocument, ByVal oClass As CscClass)
+        Throw New NotImplementedException()
+    End Sub
+
+    Public Sub StopBatchTraining(ByVal oClass As CscClass)
+        Throw New NotImplementedException()
+    End Sub
+End Module
+
+Public Class ProjectExt
+    Public Shared Function GetLockBitmap(ByVal oProject As CscProject) As Image
+        Throw New NotImplementedException()
+    End Function
+
+    Public Shared Function GetLockString(ByVal oProject As CscProject) As String
+        Throw New NotImplementedException()
+    End Function
+
+    Public Shared Sub OnProjectProperties(ByVal oProject As CscProject, ByRef bModified As Boolean)
+        Throw New NotImplementedException()
+    End Sub
+
+    Public Shared Function GetReadPassword(ByRef bCancel As Boolean) As String
+        Throw New NotImplementedException()
+    End Function
+
+    Public Shared Function GetWritePassword(ByRef bCancel As Boolean) As String
+        Throw New NotImplementedException()
+    End Function
+
+    Public Shared Function GetKBLicenseInfoString(ByVal oKBInfo As CscKnowledgeBaseInfo, ByVal oAmountExtr As CscGerAmountExtraction, ByVal oDateExtr As CscGerDatesExtraction, ByVal oOrderExtr As CscGerOrderExtraction) As String
+        Throw New NotImplementedException()
+    End Function
+End Class
+
+Public Class dlgCreateKnowledgeBase
+    Inherits Form
+
+    Public Sub DisplayCreateKBDialog(ByVal oProject As CscProject, ByVal oClass As CscClass, ByVal oOwner As IWin32Window)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+
+Public Class dlgOldImportKnowledgeBase
+    Inherits Form
+
+    Public Function ShowImportDialog(ByVal oProject As CscProject, ByVal oClass As CscClass, ByVal oOwner As IWin32Window) As Boolean
+        Throw New NotImplementedException()
+    End Function
+End Class
+
+Public Class dlgKBLicenseInfo
+    Inherits Form
+End Class
