@@ -1,5 +1,6 @@
 ' Stand-in for the file helpers of the maker's shared helper library Galtarix.Shared: the working
-' (private) folder a program's .config file names in its appSettings. Not the maker's library.
+' (private) folder a program's .config file names in its appSettings, and the document file of an
+' image. Not the maker's library.
 Imports System.IO
 
 Public Module FileFunctions
@@ -18,4 +19,10 @@ Public Module FileFunctions
         Return ""
     End Function
 
+    ''' <summary>
+    ''' The document file that belongs to an image: the same name with the extension .xdc.
+    ''' </summary>
+    Public Function GetXDocFilename(ByVal sImageFile As String) As String
+        Return System.IO.Path.ChangeExtension(sImageFile, ".xdc")
+    End Function
 End Module
