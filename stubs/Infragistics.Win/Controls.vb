@@ -15,7 +15,7 @@ Namespace Misc
 
         Public Property Appearance() As Appearance
             Get
-                If m_Appearance Is Nothing Then Appearance = New Appearance
+                If m_Appearance Is Nothing Then Me.Appearance = New Appearance
                 Return m_Appearance
             End Get
             Set(ByVal value As Appearance)
@@ -74,7 +74,7 @@ Namespace Misc
 
         Public Property Appearance() As Appearance
             Get
-                If m_Appearance Is Nothing Then Appearance = New Appearance
+                If m_Appearance Is Nothing Then Me.Appearance = New Appearance
                 Return m_Appearance
             End Get
             Set(ByVal value As Appearance)

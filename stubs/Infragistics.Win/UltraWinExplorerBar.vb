@@ -152,7 +152,7 @@ Namespace UltraWinExplorerBar
     End Class
 
     Public Class UltraExplorerBarItem
-        Private m_Key, m_Text As String
+        Private m_Text As String
         Private m_Visible As Boolean = True
         Private m_Checked As Boolean
         Friend Group As UltraExplorerBarGroup
@@ -164,14 +164,7 @@ Namespace UltraWinExplorerBar
         Public ReadOnly Property Settings As UltraExplorerBarItemSettings
         Public Property Tag As Object
 
-        Public Property Key() As String
-            Get
-                Return m_Key
-            End Get
-            Set(ByVal value As String)
-                m_Key = value
-            End Set
-        End Property
+        Public Property Key As String
 
         Public Property Text() As String
             Get
@@ -203,7 +196,7 @@ Namespace UltraWinExplorerBar
                 If m_Checked = value Then Return
                 m_Checked = value
                 If value AndAlso Group IsNot Nothing AndAlso Group.StyleOf(Me) = ItemStyle.StateButton Then
-                    For Each other As UltraExplorerBarItem In Group.Items
+                    For Each other As UltraExplorerBarItem In New List(Of UltraExplorerBarItem)(Group.Items)
                         If other IsNot Me AndAlso other.Checked Then other.Checked = False
                     Next
                 End If
@@ -398,7 +391,6 @@ Namespace UltraWinExplorerBar
         Public Sub New()
             Groups = New KeyedItems(Of UltraExplorerBarGroup)(Function(g) g.Key, AddressOf OnGroupsChanged)
             ItemSettings = New UltraExplorerBarItemSettings(AddressOf Relayout)
-            AutoScroll = True
             DoubleBuffered = True
             ResizeRedraw = True
             BackColor = SystemColors.Window
@@ -454,13 +446,14 @@ Namespace UltraWinExplorerBar
         Friend Sub Relayout()
             If m_Initializing Then Return
             m_Rows.Clear()
+            AutoScroll = Not NavigationPane()
             Dim w As Integer = ClientSize.Width
             If NavigationPane() Then
                 Dim top As Integer = ClientSize.Height - Groups.Count * ButtonHeight
                 For i As Integer = 0 To Groups.Count - 1
                     Dim g As UltraExplorerBarGroup = Groups(i)
                     m_Rows.Add(New Row With {.Group = g, .Bounds = New Rectangle(0, top + i * ButtonHeight, w, ButtonHeight)})
-                    Place(g.Container, g Is SelectedGroup, New Rectangle(0, HeaderHeight, w, top - HeaderHeight))
+                    Place(g.Container, g Is SelectedGroup, New Rectangle(0, HeaderHeight, w, Math.Max(0, top - HeaderHeight)))
                 Next
             Else
                 Dim x As Integer = Margins.Left
@@ -534,7 +527,7 @@ Namespace UltraWinExplorerBar
                 Dim title As New Rectangle(0, 0, ClientSize.Width, HeaderHeight)
                 PaintHeader(gr, title, SelectedGroup, False)
             End If
-            For Each r As Row In m_Rows
+            For Each r As Row In m_Rows.ToArray()
                 If r.Item Is Nothing Then
                     PaintHeader(gr, r.Bounds, r.Group, True)
                 Else

@@ -19,6 +19,8 @@ Namespace UltraWinStatusBar
         Public Sub New()
             Panels = New KeyedItems(Of UltraStatusPanel)(Function(p) p.Key, AddressOf OnPanelsChanged)
             ShowItemToolTips = True
+            AutoSize = False
+            Height = 23
         End Sub
 
         Public Property SizeGripVisible() As DefaultableBoolean
@@ -49,9 +51,9 @@ Namespace UltraWinStatusBar
 
         Public Sub New()
             Label.AutoSize = False
+            Label.Size = New Size(100, 18)
             Label.TextAlign = ContentAlignment.MiddleLeft
             Label.ImageAlign = ContentAlignment.MiddleLeft
-            Label.TextImageRelation = TextImageRelation.ImageBeforeText
             ProgressBarInfo = New ProgressBarInfo(Label)
             AddHandler Label.Paint, AddressOf PaintProgress
         End Sub
@@ -105,7 +107,7 @@ Namespace UltraWinStatusBar
 
         Public Property Appearance() As Appearance
             Get
-                If m_Appearance Is Nothing Then Appearance = New Appearance
+                If m_Appearance Is Nothing Then Me.Appearance = New Appearance
                 Return m_Appearance
             End Get
             Set(ByVal value As Appearance)

@@ -283,6 +283,7 @@ Namespace UltraWinToolbars
         Private m_Visible As Boolean = True
         Private m_Row, m_Column As Integer
         Friend Manager As UltraToolbarsManager
+        Friend Strip As ToolStrip
 
         Public ReadOnly Property Key As String
         Public ReadOnly Property NonInheritedTools As KeyedItems(Of ToolBase)
@@ -364,6 +365,12 @@ Namespace UltraWinToolbars
                 End If
             End Set
         End Property
+
+        ''' <summary>The menu bar spans the area's width.</summary>
+        Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            If m_Manager IsNot Nothing Then m_Manager.Changed()
+        End Sub
     End Class
 
     ''' <summary>
@@ -374,7 +381,7 @@ Namespace UltraWinToolbars
         Inherits Component
         Implements ISupportInitialize
 
-        Private m_Initializing, m_Pending As Boolean
+        Private m_Initializing As Boolean
         Friend ReadOnly Areas As New List(Of UltraToolbarsDockArea)
         ''' <summary>Every strip that shows tools; each item's Tag is its tool.</summary>
         Private ReadOnly m_Strips As New List(Of ToolStrip)
@@ -455,67 +462,49 @@ Namespace UltraWinToolbars
         End Sub
 
         ''' <summary>
-        ''' Rebuilds the toolbar rows of the dock areas; once shown, after the event being handled,
-        ''' since that may come from an item of the strips being replaced.
+        ''' Places the toolbars in the top dock area, row by row and side by side; each toolbar's
+        ''' strip is made once, after initialization, and then only shown, hidden or moved.
         ''' </summary>
         Friend Sub Changed()
-            If m_Initializing OrElse m_Pending Then Return
-            Dim shown As UltraToolbarsDockArea = Areas.Find(Function(a) a.IsHandleCreated)
-            If shown Is Nothing Then
-                Rebuild()
-            Else
-                m_Pending = True
-                shown.BeginInvoke(New MethodInvoker(AddressOf Rebuild))
-            End If
-        End Sub
-
-        Private Sub Rebuild()
-            m_Pending = False
+            If m_Initializing Then Return
             For Each area As UltraToolbarsDockArea In Areas
-                Dim old As New List(Of Control)
-                For Each c As Control In area.Controls
-                    old.Add(c)
-                    m_Strips.Remove(CType(c, ToolStrip))
-                Next
-                area.Controls.Clear()
-                old.ForEach(Sub(c) c.Dispose())
-                If area.DockedPosition = DockedPosition.Top Then BuildRows(area)
-                If area.Dock = DockStyle.Top OrElse area.Dock = DockStyle.Bottom Then
-                    area.Height = 0
-                    For Each c As Control In area.Controls
-                        area.Height += c.Height
-                    Next
-                Else
-                    area.Width = 0
+                If area.DockedPosition <> DockedPosition.Top Then
+                    area.Size = If(area.Dock = DockStyle.Bottom, New Size(area.Width, 0), New Size(0, area.Height))
+                    Continue For
                 End If
+                Dim shown As New List(Of UltraToolbar)
+                For Each tb As UltraToolbar In Toolbars
+                    If tb.Strip Is Nothing Then tb.Strip = NewStrip(tb)
+                    If tb.Strip.Parent IsNot area Then area.Controls.Add(tb.Strip)
+                    tb.Strip.Visible = tb.Visible
+                    If tb.Visible Then shown.Add(tb)
+                Next
+                shown.Sort(Function(a, b) If(a.DockedRow <> b.DockedRow, a.DockedRow.CompareTo(b.DockedRow), a.DockedColumn.CompareTo(b.DockedColumn)))
+                Dim x, y, h As Integer
+                For i As Integer = 0 To shown.Count - 1
+                    If i > 0 AndAlso shown(i).DockedRow <> shown(i - 1).DockedRow Then
+                        y += h : x = 0 : h = 0
+                    End If
+                    Dim strip As ToolStrip = shown(i).Strip
+                    strip.Location = New Point(x, y)
+                    If TypeOf strip Is MenuStrip Then strip.Width = Math.Max(strip.PreferredSize.Width, area.ClientSize.Width)
+                    x += strip.Width
+                    h = Math.Max(h, strip.Height)
+                Next
+                area.Height = y + h
             Next
         End Sub
 
-        Private Sub BuildRows(ByVal area As UltraToolbarsDockArea)
-            Dim shown As New List(Of UltraToolbar)
-            For Each tb As UltraToolbar In Toolbars
-                If tb.Visible Then shown.Add(tb)
-            Next
-            shown.Sort(Function(a, b) If(a.DockedRow <> b.DockedRow, a.DockedRow.CompareTo(b.DockedRow), a.DockedColumn.CompareTo(b.DockedColumn)))
-            Dim rows As New List(Of ToolStrip)
-            Dim i As Integer = 0
-            While i < shown.Count
-                Dim row As Integer = shown(i).DockedRow
-                Dim strip As ToolStrip = If(shown(i).IsMainMenuBar, New MenuStrip, New ToolStrip With {.GripStyle = ToolStripGripStyle.Hidden})
-                While i < shown.Count AndAlso shown(i).DockedRow = row
-                    If strip.Items.Count > 0 Then strip.Items.Add(New ToolStripSeparator)
-                    AddTools(strip.Items, shown(i).Tools, TypeOf strip Is MenuStrip)
-                    i += 1
-                End While
-                strip.Dock = DockStyle.Top
-                AddHandler strip.MouseUp, AddressOf OnStripMouseUp
-                If TypeOf strip Is MenuStrip AndAlso TypeOf DockWithinContainer Is Form Then CType(DockWithinContainer, Form).MainMenuStrip = CType(strip, MenuStrip)
-                rows.Add(strip)
-            End While
-            m_Strips.AddRange(rows)
-            rows.Reverse()
-            area.Controls.AddRange(rows.ToArray())
-        End Sub
+        Private Function NewStrip(ByVal tb As UltraToolbar) As ToolStrip
+            Dim strip As ToolStrip = If(tb.IsMainMenuBar, New MenuStrip, New ToolStrip With {.GripStyle = ToolStripGripStyle.Hidden})
+            strip.Dock = DockStyle.None
+            strip.AutoSize = Not tb.IsMainMenuBar
+            AddTools(strip.Items, tb.Tools, tb.IsMainMenuBar)
+            AddHandler strip.MouseUp, AddressOf OnStripMouseUp
+            If tb.IsMainMenuBar AndAlso TypeOf DockWithinContainer Is Form Then CType(DockWithinContainer, Form).MainMenuStrip = CType(strip, MenuStrip)
+            m_Strips.Add(strip)
+            Return strip
+        End Function
 
         Private Sub AddTools(ByVal items As ToolStripItemCollection, ByVal tools As IEnumerable(Of ToolBase), ByVal inMenu As Boolean)
             For Each t As ToolBase In tools

@@ -40,12 +40,8 @@ End Enum
 ''' <summary>Colours, image and font of an element. Image is an Image or an index into the owner's ImageList.</summary>
 Public Class Appearance
     Private m_Image As Object
-    Private m_BackColor As Color
-    Private m_BackColor2 As Color
-    Private m_BorderColor As Color
-    Private m_ForeColor As Color
 
-    ''' <summary>Raised when a property that changes the drawing is set.</summary>
+    ''' <summary>Raised when the image is set.</summary>
     Friend Event Changed As EventHandler
 
     Public Property Image() As Object
@@ -58,51 +54,14 @@ Public Class Appearance
         End Set
     End Property
 
-    Public Property BackColor() As Color
-        Get
-            Return m_BackColor
-        End Get
-        Set(ByVal value As Color)
-            m_BackColor = value
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Set
-    End Property
-
-    Public Property BackColor2() As Color
-        Get
-            Return m_BackColor2
-        End Get
-        Set(ByVal value As Color)
-            m_BackColor2 = value
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Set
-    End Property
-
-    Public Property BorderColor() As Color
-        Get
-            Return m_BorderColor
-        End Get
-        Set(ByVal value As Color)
-            m_BorderColor = value
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Set
-    End Property
-
-    Public Property ForeColor() As Color
-        Get
-            Return m_ForeColor
-        End Get
-        Set(ByVal value As Color)
-            m_ForeColor = value
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Set
-    End Property
-
+    Public Property BackColor As Color
+    Public Property BackColor2 As Color
+    Public Property BorderColor As Color
+    Public Property ForeColor As Color
     Public Property BackGradientStyle As GradientStyle
     Public Property ImageVAlign As VAlign
     Public Property TextVAlign As VAlign
     Public ReadOnly Property FontData As New FontData
-
 End Class
 
 ''' <summary>Drawing helpers for appearances.</summary>
@@ -153,7 +112,10 @@ Public Class AppearancesSmall
 
     Private Property App(ByVal i As Integer) As Appearance
         Get
-            If m_Apps(i) Is Nothing Then App(i) = New Appearance
+            If m_Apps(i) Is Nothing Then
+                m_Apps(i) = New Appearance
+                AddHandler m_Apps(i).Changed, AddressOf OnChanged
+            End If
             Return m_Apps(i)
         End Get
         Set(ByVal value As Appearance)
