@@ -12,6 +12,8 @@ Public Class ctlDocEditor
 
     Private m_eDisplayMode As eDisplayMode
     Private m_lCurrentPage As Integer
+    Private m_oViewerObserver As Object
+    Private m_bAllowFieldEditing As Boolean
 
     Public Property ContrastedHighlighting() As Boolean
     Public Property CurrentAlternativeIndex() As Integer = -1
@@ -45,6 +47,7 @@ Public Class ctlDocEditor
     End Sub
 
     Public Sub SetViewerObserver(ByVal oViewerObserver As Object, ByVal bEnable As Boolean)
+        m_oViewerObserver = If(bEnable, oViewerObserver, Nothing)
     End Sub
 
     Public Sub ShowXDocFieldButton(ByVal bShow As Boolean)
@@ -52,6 +55,7 @@ Public Class ctlDocEditor
     End Sub
 
     Public Sub SetAllowFieldEditing(ByVal bAllow As Boolean)
+        m_bAllowFieldEditing = bAllow
     End Sub
 
     Public Sub DeactivateNonTrainableFields()
