@@ -232,11 +232,23 @@ namespace Galtarix.Server.Scheduler
         private void AddAndStartProxy(BatchProcessingProxy Proxy)
         {
             m_Mutex.WaitOne();
-            // Registered before Start so that a worker thread calling MustStopProxy from inside
-            // Start finds its own entry.
-            m_ActiveProxyPool[Proxy.Id] = Proxy;
-            Proxy.Start();
-            m_Mutex.ReleaseMutex();
+            try
+            {
+                // Registered before Start so that a worker thread calling MustStopProxy from inside
+                // Start finds its own entry.
+                m_ActiveProxyPool[Proxy.Id] = Proxy;
+                Proxy.Start();
+            }
+            catch
+            {
+                // A proxy whose worker could not be started has no thread to remove it later.
+                m_ActiveProxyPool.Remove(Proxy.Id);
+                throw;
+            }
+            finally
+            {
+                m_Mutex.ReleaseMutex();
+            }
         }
 
         /// <summary>

@@ -165,6 +165,14 @@ namespace Galtarix.Server.Scheduler
             catch (Exception oErr)
             {
                 m_Logger.LogBatchProcessingProxy(LogLevel.LOG_ERROR, m_Id, oErr.Message);
+                try
+                {// not to leave a worker process behind that could not be reached
+                    if (!m_Process.HasExited)
+                    {
+                        m_Process.Kill();
+                    }
+                }
+                catch { }
                 throw;
             }
         }
