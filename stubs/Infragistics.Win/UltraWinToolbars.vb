@@ -34,7 +34,7 @@ Namespace UltraWinToolbars
         DisplayToolImage
     End Enum
 
-    Public Class ToolClickEventArgs
+    Public Class ToolEventArgs
         Inherits EventArgs
         Public ReadOnly Property Tool As ToolBase
 
@@ -43,12 +43,19 @@ Namespace UltraWinToolbars
         End Sub
     End Class
 
-    Public Class BeforeToolDropdownEventArgs
-        Inherits EventArgs
-        Public ReadOnly Property Tool As ToolBase
+    Public Class ToolClickEventArgs
+        Inherits ToolEventArgs
 
         Public Sub New(ByVal tool As ToolBase)
-            Me.Tool = tool
+            MyBase.New(tool)
+        End Sub
+    End Class
+
+    Public Class BeforeToolDropdownEventArgs
+        Inherits ToolEventArgs
+
+        Public Sub New(ByVal tool As ToolBase)
+            MyBase.New(tool)
         End Sub
     End Class
 
@@ -65,14 +72,10 @@ Namespace UltraWinToolbars
         Private m_Caption As String
         Private m_Enabled As Boolean = True
         Private m_Visible As Boolean = True
-        Private m_Shortcut As Shortcut
-        Private m_ToolTipText As String
-        Private m_DisplayStyle As ToolDisplayStyle
         Friend Checked As Boolean
 
         Friend Sub New(ByVal tool As ToolBase)
             m_Tool = tool
-            AddHandler AppearancesSmall.Changed, Sub(s, e) Notify()
         End Sub
 
         Friend Sub Notify()
@@ -110,36 +113,10 @@ Namespace UltraWinToolbars
             End Set
         End Property
 
-        Public Property Shortcut() As Shortcut
-            Get
-                Return m_Shortcut
-            End Get
-            Set(ByVal value As Shortcut)
-                m_Shortcut = value
-                Notify()
-            End Set
-        End Property
-
-        Public Property ToolTipText() As String
-            Get
-                Return m_ToolTipText
-            End Get
-            Set(ByVal value As String)
-                m_ToolTipText = value
-                Notify()
-            End Set
-        End Property
-
-        Public Property DisplayStyle() As ToolDisplayStyle
-            Get
-                Return m_DisplayStyle
-            End Get
-            Set(ByVal value As ToolDisplayStyle)
-                m_DisplayStyle = value
-                Notify()
-            End Set
-        End Property
-
+        ''' <summary>Set before the toolbars are shown, as are the appearances.</summary>
+        Public Property Shortcut As Shortcut
+        Public Property ToolTipText As String
+        Public Property DisplayStyle As ToolDisplayStyle
         Public Property Category As String
         Public Property CustomizerCaption As String
         Public Property CustomizerDescription As String
@@ -401,13 +378,9 @@ Namespace UltraWinToolbars
         Public Property ShowFullMenusDelay As Integer
         Public Property Style As ToolbarStyle
 
-        Public Sub New()
+        Public Sub New(Optional ByVal container As IContainer = Nothing)
             Tools = New KeyedItems(Of ToolBase)(Function(t) t.Key, AddressOf OnToolAdded)
             Toolbars = New KeyedItems(Of UltraToolbar)(Function(t) t.Key, AddressOf OnToolbarAdded)
-        End Sub
-
-        Public Sub New(ByVal container As IContainer)
-            Me.New()
             If container IsNot Nothing Then container.Add(Me)
         End Sub
 
