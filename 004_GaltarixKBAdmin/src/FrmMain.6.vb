@@ -350,10 +350,10 @@ Partial Public Class frmMain
                     ProjectModified(True)
                 End If
 
-            ' End stops the process at once. FormClosing and Closed handlers do not run, and the
-            ' project is not saved.
+            ' Closing runs the FormClosing and Closed handlers: the save prompt, the lock released
+            ' and the settings saved.
             Case "Exit"
-                End
+                Close()
 
 
             ' RecentProj0 to RecentProj9 map to recent-project slots 0 to 9.

@@ -575,12 +575,12 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub m_oProject_AskForReadPassword(ByRef strReadPassword As String, ByRef pvbCancel As Boolean)
+    Private Sub m_oProject_AskForReadPassword(ByRef strReadPassword As String, ByRef pvbCancel As Boolean) Handles m_oProject.AskForReadPassword
         ' GetReadPassword sets the ByRef cancel flag that goes back to the project.
         strReadPassword = ProjectExt.GetReadPassword(pvbCancel)
     End Sub
 
-    Private Sub m_oProject_AskForWritePassword(ByRef strWritePassword As String, ByRef pvbCancel As Boolean)
+    Private Sub m_oProject_AskForWritePassword(ByRef strWritePassword As String, ByRef pvbCancel As Boolean) Handles m_oProject.AskForWritePassword
         strWritePassword = ProjectExt.GetWritePassword(pvbCancel)
     End Sub
 

@@ -322,6 +322,9 @@ Partial Public Class frmMain
             ' reported as a lock held elsewhere. The stream stays open in m_ProjectLockFile until
             ' ReleaseLock.
             m_ProjectLockFile = New FileStream(sLockName, FileMode.Create, FileAccess.Write, FileShare.None)
+            ' Where sharing modes hold only within one process, the byte lock keeps other
+            ' processes out.
+            Try : m_ProjectLockFile.Lock(0, 1) : Catch : m_ProjectLockFile.Close() : m_ProjectLockFile = Nothing : Throw : End Try
         Catch ex As System.Exception
             Dim msg = String.Format(m_oResMgr.GetString("ProjFileLocked"), ProjFilename)
             MsgBox(msg, MsgBoxStyle.Information, m_IOEM.MsgBoxTitle)
@@ -417,7 +420,7 @@ Partial Public Class frmMain
         End If
 
         ' Example: C:\kb\p.fpr gives C:\kb. RefSettings.xml is read from this folder.
-        m_ProjectBasePath = Mid(Filename, 1, InStrRev(Filename, "\") - 1)
+        m_ProjectBasePath = Path.GetDirectoryName(Path.GetFullPath(Filename))
         Try
             m_oProject.Load(Filename)
 

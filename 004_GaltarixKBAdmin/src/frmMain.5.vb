@@ -87,10 +87,8 @@ Partial Public Class frmMain
         Dim sTitle As String
         ' Len treats Nothing as length 0, so a Nothing name also shows the bare caption.
         If Len(sProjectFilename) > 0 Then
-            ' InStrRev gives the position of the last backslash, and Mid starts one past it.
-            ' For "C:\Projects\Invoice.fpr" that is position 12, so the title becomes
-            ' "Invoice.fpr". With no backslash, InStrRev returns 0 and the whole name is kept.
-            sTitle = Mid(sProjectFilename, InStrRev(sProjectFilename, "\") + 1)
+            ' For "C:\Projects\Invoice.fpr" the title becomes "Invoice.fpr".
+            sTitle = Path.GetFileName(sProjectFilename)
             If bReadonly Then
                 Me.Text = m_FormCaption & " - " & sTitle & " " & m_oResMgr.GetString("Readonly")
             Else

@@ -139,6 +139,19 @@ Namespace Memphis.Forms
         Inherits IMpsRecogProfile
     End Interface
 
+    ''' <summary>
+    ''' A page recognition profile of the project, known by its ID.
+    ''' </summary>
+    Public Class MpsPageRecogProfile
+        Implements IMpsPageRecogProfile
+
+        Public Sub New(ByVal lID As Integer)
+            ID = lID
+        End Sub
+
+        Public ReadOnly Property ID() As Integer Implements IMpsRecogProfile.ID
+    End Class
+
     Public Enum MpsRotationType
         MpsRotationNone = 0
         MpsRotation90 = 1

@@ -1,5 +1,24 @@
 ' Stand-in for the document engine's project library (Galtarix.Cascade.Project): the project, its
 ' classes, fields and locators. Plain stand-in; not the maker's engine.
+'
+' The project file (.fpr) is the stand-in's own plain XML; CscProject.Load reads it, Save writes it:
+'   <Project InvoiceProject="false" DefaultClassId="1" ReadPassword="" WritePassword="">
+'     <OnlineLearning Enabled="true" Path="/data/ol"/>
+'     <RecogProfile ID="1" Default="true"/>                 recognition profiles, one the default
+'     <TableModel Name="LineItems"/>
+'     <Class ID="1" Name="Invoice" Base="true" DefaultTrainingFolder="">   Base: a base class
+'       <Field Name="Total"/>
+'       <Locator Name="Amounts" Method="GerAmounts" Derived="false">      Method: an extraction
+'         <KnowledgeBase Name="amounts.kba"/>    method's type key (GerAmounts, GerDates, GerOrder of
+'       </Locator>                               Cascade.InvoiceLoc: knowledge bases it uses); none
+'     </Class>                                   for a locator without one
+'   </Project>
+' Every attribute but the names may be left out (false, 0 or empty). Passwords stand in the file
+' as they are typed; with CheckPassword set, Load asks for them through AskForReadPassword and
+' AskForWritePassword.
+Imports System.IO
+Imports System.Xml.Linq
+
 Namespace Cascade.Project
 
     Public Class CscProject
@@ -18,8 +37,15 @@ Namespace Cascade.Project
         Public Property OLEnabled() As Boolean
         Public Property OLPath() As String = ""
         Public Property CheckPassword() As Boolean
-        Public Property HasWritePassword() As Boolean
+        Public Property ReadPassword() As String = ""
+        Public Property WritePassword() As String = ""
         Public Property WritePasswordEntered() As Boolean
+
+        Public ReadOnly Property HasWritePassword() As Boolean
+            Get
+                Return WritePassword <> ""
+            End Get
+        End Property
         Public ReadOnly Property BaseClasses() As New CscBaseClasses
         Public ReadOnly Property RecogProfiles() As New CscRecogProfiles
         Public ReadOnly Property TableModels() As New CscList(Of CscTableModel)
@@ -58,21 +84,126 @@ Namespace Cascade.Project
             [ReadOnly] = False
             IsInvoiceProject = False
             OLEnabled = False
-            HasWritePassword = False
+            ReadPassword = ""
+            WritePassword = ""
             WritePasswordEntered = False
             DefaultClassId = 0
         End Sub
 
+        ''' <summary>
+        ''' Reads the project file (format at the top of this file). A wrong or withheld read
+        ''' password stops the load; the write password, when given right, allows saving.
+        ''' </summary>
         Public Sub Load(ByVal sFilename As String)
-            Throw New NotImplementedException()
+            Dim oRoot As XElement = XDocument.Load(sFilename).Root
+            If oRoot.Name <> "Project" Then Throw New InvalidDataException(sFilename & " is not a project file.")
+            Clear()
+            If CheckPassword AndAlso oRoot.@ReadPassword <> "" Then
+                Dim sPassword As String = "", bCancel As Boolean
+                RaiseEvent AskForReadPassword(sPassword, bCancel)
+                If bCancel OrElse sPassword <> oRoot.@ReadPassword Then Throw New UnauthorizedAccessException("No valid read password was entered for " & sFilename & ".")
+            End If
+            ReadPassword = oRoot.@ReadPassword & ""
+            WritePassword = oRoot.@WritePassword & ""
+            If CheckPassword AndAlso HasWritePassword Then
+                Dim sPassword As String = "", bCancel As Boolean
+                RaiseEvent AskForWritePassword(sPassword, bCancel)
+                WritePasswordEntered = Not bCancel AndAlso sPassword = WritePassword
+            End If
+            IsInvoiceProject = Flag(oRoot.@InvoiceProject)
+            DefaultClassId = Val(oRoot.@DefaultClassId)
+            OLEnabled = Flag(oRoot.<OnlineLearning>.@Enabled)
+            OLPath = oRoot.<OnlineLearning>.@Path & ""
+            For Each oElement As XElement In oRoot.<RecogProfile>
+                RecogProfiles.Add(New Memphis.Forms.MpsPageRecogProfile(CInt(Val(oElement.@ID))))
+                If Flag(oElement.@Default) Then RecogProfiles.DefaultProfileIdPr = CInt(Val(oElement.@ID))
+            Next
+            For Each oElement As XElement In oRoot.<TableModel>
+                TableModels.Add(New CscTableModel With {.Name = oElement.@Name})
+            Next
+            Dim oRegistry As New CscExtractionMethodRegistry
+            For Each oElement As XElement In oRoot.<Class>
+                Dim oClass As New CscClass With {.ID = CInt(Val(oElement.@ID)), .Name = oElement.@Name & "", .DefaultTrainingFolder = oElement.@DefaultTrainingFolder & ""}
+                For Each oField As XElement In oElement.<Field>
+                    oClass.Fields.Add(New CscFieldDef With {.Name = oField.@Name & ""})
+                Next
+                For Each oLocElement As XElement In oElement.<Locator>
+                    Dim oLocator As New CscLocatorDef With {.Name = oLocElement.@Name & "", .Derived = Flag(oLocElement.@Derived)}
+                    If oLocElement.@Method <> "" Then oLocator.AssignLocatorMethod(oRegistry.CreateExtractionMethod(oLocElement.@Method))
+                    For Each oKB As XElement In oLocElement.<KnowledgeBase>
+                        CType(oLocator.LocatorMethod, InvoiceLoc.CscKBExtractionMethod).UseKnowledgeBase(oKB.@Name)
+                    Next
+                    oClass.Locators.Add(oLocator)
+                Next
+                m_Classes.Add(oClass)
+                If Flag(oElement.@Base) Then BaseClasses.Add(oClass)
+            Next
+            FileName = sFilename
         End Sub
 
+        ''' <summary>
+        ''' Writes the project file (format at the top of this file); a read-only project is not
+        ''' written.
+        ''' </summary>
         Public Sub Save(ByVal sFilename As String)
-            Throw New NotImplementedException()
+            If [ReadOnly] Then Throw New InvalidOperationException("The project is read-only and is not saved.")
+            Dim oRoot = <Project InvoiceProject=<%= IsInvoiceProject %> DefaultClassId=<%= DefaultClassId %>
+                            ReadPassword=<%= ReadPassword %> WritePassword=<%= WritePassword %>>
+                            <OnlineLearning Enabled=<%= OLEnabled %> Path=<%= OLPath %>/>
+                        </Project>
+            For Each oProfile As Memphis.Forms.IMpsPageRecogProfile In RecogProfiles
+                oRoot.Add(<RecogProfile ID=<%= oProfile.ID %> Default=<%= oProfile.ID = RecogProfiles.DefaultProfileIdPr %>/>)
+            Next
+            For Each oModel As CscTableModel In TableModels
+                oRoot.Add(<TableModel Name=<%= oModel.Name %>/>)
+            Next
+            For Each oClass As CscClass In m_Classes
+                Dim oElement = <Class ID=<%= oClass.ID %> Name=<%= oClass.Name %> Base=<%= BaseClasses.Contains(oClass) %>
+                                   DefaultTrainingFolder=<%= oClass.DefaultTrainingFolder %>>
+                                   <%= From oField In oClass.Fields Select <Field Name=<%= oField.Name %>/> %>
+                               </Class>
+                For Each oLocator As CscLocatorDef In oClass.Locators
+                    Dim oLocElement = <Locator Name=<%= oLocator.Name %> Derived=<%= oLocator.Derived %>/>
+                    Dim oMethod = TryCast(oLocator.LocatorMethod, InvoiceLoc.CscKBExtractionMethod)
+                    If oLocator.LocatorMethod IsNot Nothing Then oLocElement.@Method = oLocator.LocatorMethod.Name
+                    For i As Integer = 0 To If(oMethod Is Nothing, 0, oMethod.UsedKnowledgeBaseCount) - 1
+                        oLocElement.Add(<KnowledgeBase Name=<%= oMethod.UsedKnowledgeBaseName(i) %>/>)
+                    Next
+                    oElement.Add(oLocElement)
+                Next
+                oRoot.Add(oElement)
+            Next
+            oRoot.Save(sFilename)
+            FileName = sFilename
         End Sub
 
+        ''' <summary>
+        ''' Checks the definition: classes with unique names and IDs, each with uniquely named
+        ''' fields; the default class and the base classes an invoice project needs; the online
+        ''' learning folder. sMessage says what is wrong, one line each.
+        ''' </summary>
         Public Function ValidateDefinition(ByRef sMessage As String) As Boolean
-            Throw New NotImplementedException()
+            Dim oErrors As New List(Of String)
+            If m_Classes.Count = 0 Then oErrors.Add("The project has no classes.")
+            For Each oClass As CscClass In m_Classes
+                If oClass.Name = "" Then oErrors.Add("The class with the ID " & oClass.ID & " has no name.")
+                If m_Classes.Where(Function(c) c.Name = oClass.Name).Count() > 1 Then oErrors.Add("More than one class is named " & oClass.Name & ".")
+                If m_Classes.Where(Function(c) c.ID = oClass.ID).Count() > 1 Then oErrors.Add("More than one class has the ID " & oClass.ID & ".")
+                If oClass.Fields.Count = 0 Then oErrors.Add("The class " & oClass.Name & " has no fields.")
+                For Each oField As CscFieldDef In oClass.Fields
+                    If oField.Name = "" Then oErrors.Add("The class " & oClass.Name & " has a field without a name.")
+                    If oClass.Fields.Where(Function(f) f.Name = oField.Name).Count() > 1 Then oErrors.Add("The class " & oClass.Name & " has more than one field named " & oField.Name & ".")
+                Next
+            Next
+            If DefaultClassId > 0 AndAlso ClassByID(DefaultClassId) Is Nothing Then oErrors.Add("The default class ID " & DefaultClassId & " names no class.")
+            If IsInvoiceProject AndAlso BaseClasses.Count = 0 Then oErrors.Add("The invoice project has no base class.")
+            If OLEnabled AndAlso OLPath = "" Then oErrors.Add("Online learning is enabled but has no folder.")
+            sMessage = String.Join(vbCrLf, oErrors.Distinct())
+            Return oErrors.Count = 0
+        End Function
+
+        Private Shared Function Flag(ByVal sValue As String) As Boolean
+            Return String.Equals(sValue, "true", StringComparison.OrdinalIgnoreCase)
         End Function
 
         Public Sub ClassifyXDoc(ByVal XDoc As CscXDocument)
@@ -135,7 +266,12 @@ Namespace Cascade.Project
 
     Public Class CscExtractionMethodRegistry
         Public Function CreateExtractionMethod(ByVal sTypeKey As String) As ICscExtractionMethod
-            Throw New NotImplementedException()
+            Select Case sTypeKey
+                Case "GerAmounts" : Return New InvoiceLoc.CscGerAmountExtraction()
+                Case "GerDates" : Return New InvoiceLoc.CscGerDatesExtraction()
+                Case "GerOrder" : Return New InvoiceLoc.CscGerOrderExtraction()
+            End Select
+            Throw New ArgumentException("The engine has no extraction method " & sTypeKey & ".")
         End Function
     End Class
 
@@ -226,8 +362,21 @@ Namespace Cascade.Project
         Public Property Description() As String = ""
         Public Property IsLicenseProtected() As Boolean
 
+        ''' <summary>
+        ''' Reads a knowledge-base file of the stand-in, plain XML:
+        ''' &lt;KnowledgeBase Type="GerAmounts" Algorithm="General|Specific" Owner="" Description=""
+        ''' LicenseProtected="false"&gt; with one &lt;Sample/&gt; per trained document.
+        ''' </summary>
         Public Sub LoadInfo(ByVal sFilename As String)
-            Throw New NotImplementedException()
+            Dim oRoot As XElement = XDocument.Load(sFilename).Root
+            If oRoot.Name <> "KnowledgeBase" Then Throw New InvalidDataException(Path.GetFileName(sFilename) & " is not a knowledge base.")
+            FileName = sFilename
+            KnowledgeBaseType = oRoot.@Type & ""
+            KnowledgeBaseAlgo = If(oRoot.@Algorithm = "Specific", CscKnowledgeBaseAlgo.CscKBAlgoSpecific, CscKnowledgeBaseAlgo.CscKBAlgoGeneral)
+            DocumentCount = oRoot.<Sample>.Count()
+            Owner = oRoot.@Owner & ""
+            Description = oRoot.@Description & ""
+            IsLicenseProtected = oRoot.@LicenseProtected = "true"
         End Sub
     End Class
 

@@ -24,12 +24,19 @@ End Interface
 Public Module modExtrTrainSet
     Private Const TRAINING_EXCLUDE_FILE As String = "TrainingExclude.lck"
 
+    ''' <summary>
+    ''' A class's training folders lie in TrainingSets/&lt;class name&gt; beside the project file; ""
+    ''' is that base folder, which holds the default training set.
+    ''' </summary>
     Public Function GetExtractionTrainingPath(ByVal oProject As CscProject, ByVal oClass As CscClass, ByVal sFolder As String) As String
-        Throw New NotImplementedException()
+        Return Path.Combine(Path.GetDirectoryName(Path.GetFullPath(oProject.FileName)), "TrainingSets", oClass.Name, sFolder)
     End Function
 
+    ''' <summary>
+    ''' The project's knowledge bases lie in KnowledgeBases beside the project file.
+    ''' </summary>
     Public Function GetKnowledgeBaseFolder(ByVal oProject As CscProject) As String
-        Throw New NotImplementedException()
+        Return Path.Combine(Path.GetDirectoryName(Path.GetFullPath(oProject.FileName)), "KnowledgeBases")
     End Function
 
     ''' <summary>

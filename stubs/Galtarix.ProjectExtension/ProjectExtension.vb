@@ -99,29 +99,51 @@ Public Module modInvoiceTraining
     End Sub
 End Module
 
+''' <summary>
+''' Project helpers of the library: the project's lock state, its properties dialog and the
+''' password questions that the project asks through its events.
+''' </summary>
 Public Class ProjectExt
+    ''' <summary>
+    ''' A closed lock for a project guarded by a write password, an open one otherwise.
+    ''' </summary>
     Public Shared Function GetLockBitmap(ByVal oProject As CscProject) As Image
-        Throw New NotImplementedException()
+        Dim oBitmap As New Bitmap(16, 16)
+        Using g As Graphics = Graphics.FromImage(oBitmap), oPen As New Pen(Color.DimGray, 2)
+            g.DrawArc(oPen, If(oProject.HasWritePassword, 4, 8), 1, 8, 10, 180, 180)
+            g.FillRectangle(If(oProject.HasWritePassword, Brushes.Goldenrod, Brushes.Silver), 2, 7, 12, 8)
+        End Using
+        Return oBitmap
     End Function
 
     Public Shared Function GetLockString(ByVal oProject As CscProject) As String
-        Throw New NotImplementedException()
+        If Not oProject.HasWritePassword Then Return "The project has no write password."
+        Return "The project is guarded by a write password" & If(oProject.WritePasswordEntered, ", which was entered.", ", which was not entered: it is read-only.")
     End Function
 
+    ''' <summary>
+    ''' Shows the project's properties; a writable project's online learning and passwords can be
+    ''' changed there. bModified tells whether anything changed.
+    ''' </summary>
     Public Shared Sub OnProjectProperties(ByVal oProject As CscProject, ByRef bModified As Boolean)
-        Throw New NotImplementedException()
+        Using dlg As New dlgProjectProperties(oProject)
+            If dlg.ShowDialog() = DialogResult.OK Then bModified = dlg.Apply(oProject)
+        End Using
     End Sub
 
     Public Shared Function GetReadPassword(ByRef bCancel As Boolean) As String
-        Throw New NotImplementedException()
+        Return dlgPassword.Ask("Read password of the project:", bCancel)
     End Function
 
     Public Shared Function GetWritePassword(ByRef bCancel As Boolean) As String
-        Throw New NotImplementedException()
+        Return dlgPassword.Ask("Write password of the project (Cancel opens it read-only):", bCancel)
     End Function
 
+    ''' <summary>
+    ''' The licence column of a knowledge base: the stand-in holds no activation codes.
+    ''' </summary>
     Public Shared Function GetKBLicenseInfoString(ByVal oKBInfo As CscKnowledgeBaseInfo, ByVal oAmountExtr As CscGerAmountExtraction, ByVal oDateExtr As CscGerDatesExtraction, ByVal oOrderExtr As CscGerOrderExtraction) As String
-        Throw New NotImplementedException()
+        Return If(oKBInfo.IsLicenseProtected, "Protected, no activation code", "Not protected")
     End Function
 End Class
 

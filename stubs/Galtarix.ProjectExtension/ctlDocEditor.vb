@@ -14,6 +14,11 @@ Public Class ctlDocEditor
     Private m_lCurrentPage As Integer
     Private m_oViewerObserver As Object
     Private m_bAllowFieldEditing As Boolean
+    Private m_oProject As CscProject
+    Private m_oClass As CscClass
+    Private m_oTrainingDialog As ITrainingDialog
+    Private m_bShowXDocFieldButton As Boolean
+    Private m_bNonTrainableFieldsInactive As Boolean
 
     Public Property ContrastedHighlighting() As Boolean
     Public Property CurrentAlternativeIndex() As Integer = -1
@@ -42,8 +47,18 @@ Public Class ctlDocEditor
         End Set
     End Property
 
+    ''' <summary>
+    ''' Sets the editor up for a project and the class whose fields it shows.
+    ''' </summary>
     Public Sub InitializeDocEditor(ByVal oViewerObserver As Object, ByVal oProject As CscProject, ByVal oClass As CscClass, ByVal bShowXDocFieldButton As Boolean, ByVal bAllowFieldEditing As Boolean, ByVal oTrainingDialog As ITrainingDialog)
-        Throw New NotImplementedException()
+        m_oViewerObserver = oViewerObserver
+        m_oProject = oProject
+        m_oClass = oClass
+        m_bShowXDocFieldButton = bShowXDocFieldButton
+        m_bAllowFieldEditing = bAllowFieldEditing
+        m_oTrainingDialog = oTrainingDialog
+        m_bNonTrainableFieldsInactive = False
+        Clear()
     End Sub
 
     Public Sub SetViewerObserver(ByVal oViewerObserver As Object, ByVal bEnable As Boolean)
@@ -51,15 +66,18 @@ Public Class ctlDocEditor
     End Sub
 
     Public Sub ShowXDocFieldButton(ByVal bShow As Boolean)
-        Throw New NotImplementedException()
+        m_bShowXDocFieldButton = bShow
     End Sub
 
     Public Sub SetAllowFieldEditing(ByVal bAllow As Boolean)
         m_bAllowFieldEditing = bAllow
     End Sub
 
+    ''' <summary>
+    ''' Fields that training cannot learn are then shown inactive.
+    ''' </summary>
     Public Sub DeactivateNonTrainableFields()
-        Throw New NotImplementedException()
+        m_bNonTrainableFieldsInactive = True
     End Sub
 
     Public Sub DisplayDocument(ByVal oXDoc As CscXDocument)
