@@ -4,6 +4,7 @@ Imports Infragistics.Win.UltraWinExplorerBar
 Imports Infragistics.Win.UltraWinToolbars
 Imports Xunit
 
+<Collection("KBAdmin")>
 Public Class KBAdminMainWindowTests
 
     ''' <summary>
