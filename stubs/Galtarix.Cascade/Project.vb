@@ -15,7 +15,8 @@
 '   </Project>
 ' Every attribute but the names may be left out (false, 0 or empty). Passwords stand in the file
 ' as they are typed; with CheckPassword set, Load asks for them through AskForReadPassword and
-' AskForWritePassword.
+' AskForWritePassword. Beside the file lie TrainingSets/<class>/ and KnowledgeBases/
+' (Galtarix.Locator.modExtrTrainSet); CscKnowledgeBaseInfo.LoadInfo tells the knowledge-base file.
 Imports System.IO
 Imports System.Xml.Linq
 
