@@ -1,12 +1,15 @@
+Imports System.IO
 Imports Galtarix.ProjectExtension
 Imports Galtarix.Cascade.Project
 Imports Galtarix.Shared
+Imports Galtarix.Locator
 
 ''' <summary>
-''' The training-folder view of the main window: the documents of one training folder with their
-''' viewer. The main window shows it when a training folder is checked in the knowledge-base
-''' explorer group, and drives it as document viewer, document folder and refresh target. The
-''' listing, viewer and document jobs come with the training-set work.
+''' The training-folder view of the main window: the documents of one training folder of the class
+''' for extraction training, and the selected one in a document viewer placed right of the list,
+''' below it or not at all. The main window shows it when a training folder is checked in the
+''' knowledge-base explorer group, and drives it as document viewer, document folder and refresh
+''' target.
 ''' </summary>
 Public Class ctlTrainsetFolder
     Inherits System.Windows.Forms.UserControl
@@ -22,9 +25,20 @@ Public Class ctlTrainsetFolder
     Private m_oProject As CscProject
     Private m_oKBExBar As ctlKnowledgeBaseExBarCtrl
     Private m_sTrainingFolder As String = ""
-    Private m_eDisplayMode As eDisplayMode
+    Private m_sFolderPath As String = ""
+    Private m_DocIndex As Integer = -1
+    Private m_oXDoc As Galtarix.Cascade.XDoc.CscXDocument
     Private m_eViewerMode As eViewerMode = eViewerMode.ViewerModeRight
+
+    Private m_oResMgr As New System.Resources.ResourceManager("Galtarix.KBAdmin.ctlTrainsetFolder_lng", GetType(ctlTrainsetFolder).Module.Assembly)
 #End Region
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        colDocument.Text = m_oResMgr.GetString("ColDocument")
+        colDate.Text = m_oResMgr.GetString("ColDate")
+    End Sub
 
 #Region "public"
     Public Event DocumentCountChanged(ByVal TrainingFolder As String, ByVal DocCount As Integer)
@@ -39,9 +53,15 @@ Public Class ctlTrainsetFolder
         m_oKBExBar = oKBExBar
     End Sub
 
+    ''' <summary>
+    ''' Lists the documents of a training folder ("" is the default one) and shows the first.
+    ''' </summary>
     Public Sub DisplayTrainingFolder(ByVal oProject As CscProject, ByVal sTrainingFolder As String)
         m_oProject = oProject
         m_sTrainingFolder = sTrainingFolder
+        m_sFolderPath = GetExtractionTrainingPath(oProject, m_oExtrTrainClass, sTrainingFolder)
+        CtlDocEditor1.InitializeDocEditor(Nothing, oProject, m_oExtrTrainClass, False, False, Nothing)
+        FillDocumentList("")
     End Sub
 
     Public ReadOnly Property TrainingFolder() As String
@@ -52,7 +72,7 @@ Public Class ctlTrainsetFolder
 
     Public ReadOnly Property HaveCurrentDocument() As Boolean
         Get
-            Return False
+            Return m_DocIndex >= 0
         End Get
     End Property
 
@@ -66,80 +86,184 @@ Public Class ctlTrainsetFolder
     End Sub
 
     Public Sub SetViewerRight()
-        m_eViewerMode = eViewerMode.ViewerModeRight
+        SetViewerMode(eViewerMode.ViewerModeRight, Orientation.Vertical, SplitContainer1.Width * 2 \ 5)
     End Sub
 
     Public Sub SetViewerBottom()
-        m_eViewerMode = eViewerMode.ViewerModeBottom
+        SetViewerMode(eViewerMode.ViewerModeBottom, Orientation.Horizontal, SplitContainer1.Height \ 3)
     End Sub
 
     Public Sub SetViewerOff()
         m_eViewerMode = eViewerMode.ViewerModeOff
+        SplitContainer1.Panel2Collapsed = True
     End Sub
 
     Public Function GetViewerMode() As eViewerMode
         Return m_eViewerMode
     End Function
 
+    ''' <summary>
+    ''' Lists the folder again, staying on the current document while it is there.
+    ''' </summary>
     Public Shadows Sub Refresh() Implements IRefresh.Refresh
+        FillDocumentList(GetCurrentXDocFilename())
+    End Sub
+#End Region
+
+#Region "private"
+    ''' <summary>
+    ''' Lists the folder's documents by name, raises DocumentCountChanged (-1 for a missing folder)
+    ''' and shows the document sSelect, else the first one.
+    ''' </summary>
+    Private Sub FillDocumentList(ByVal sSelect As String)
+        Dim oFolder As New DirectoryInfo(m_sFolderPath)
+        Dim aFiles() As FileInfo = {}
+        Dim lSelect As Integer
+
+        lblHeader.Text = String.Format(m_oResMgr.GetString("LabelTrainingFolder"), m_sFolderPath)
+        If oFolder.Exists Then
+            aFiles = oFolder.GetFiles("*.xdc")
+            Array.Sort(aFiles, Function(a, b) String.Compare(a.Name, b.Name, True))
+        End If
+        RaiseEvent OnSetStatusInfo(String.Format(m_oResMgr.GetString("StatusInfoLoadingTrainingFolder"), aFiles.Length))
+
+        m_DocIndex = -1
+        lvwDocuments.BeginUpdate()
+        lvwDocuments.Items.Clear()
+        For Each oFile As FileInfo In aFiles
+            Dim oItem As ListViewItem = lvwDocuments.Items.Add(oFile.Name)
+            oItem.SubItems.Add(oFile.LastWriteTime.ToString)
+            oItem.Tag = oFile.FullName
+        Next
+        lvwDocuments.EndUpdate()
+        RaiseEvent DocumentCountChanged(m_sTrainingFolder, If(oFolder.Exists, aFiles.Length, -1))
+
+        lSelect = Math.Max(Array.FindIndex(aFiles, Function(f) f.FullName = sSelect), 0)
+        ShowDocument(If(aFiles.Length > 0, lSelect, -1))
+        RaiseEvent OnSetStatusInfo("")
+    End Sub
+
+    ''' <summary>
+    ''' Makes the document at lIndex (-1: none) the current one and shows it in the viewer; the
+    ''' images of the one shown before are freed.
+    ''' </summary>
+    Private Sub ShowDocument(ByVal lIndex As Integer)
+        Dim oPrevXDoc As Galtarix.Cascade.XDoc.CscXDocument = m_oXDoc
+
+        m_DocIndex = lIndex
+        m_oXDoc = Nothing
+        If lIndex >= 0 Then
+            lvwDocuments.Items(lIndex).Selected = True
+            lvwDocuments.Items(lIndex).EnsureVisible()
+            Try
+                m_oXDoc = New Galtarix.Cascade.XDoc.CscXDocumentClass
+                m_oXDoc.Load(GetCurrentXDocFilename())
+                CtlDocEditor1.DisplayDocument(m_oXDoc)
+            Catch ex As Exception
+                dlgErrorMessage.ShowErrorEx(ex, "", String.Format(m_oResMgr.GetString("ErrorLoadingXDoc"), lvwDocuments.Items(lIndex).Text), False)
+            End Try
+        Else
+            CtlDocEditor1.DisplayDocument(Nothing)
+        End If
+        If oPrevXDoc IsNot Nothing Then oPrevXDoc.CDoc.UnloadImages()
+
+        RaiseEvent CurrentDocumentChanged(m_DocIndex, m_DocIndex > 0, m_DocIndex < lvwDocuments.Items.Count - 1)
+    End Sub
+
+    Private Sub SetViewerMode(ByVal eMode As eViewerMode, ByVal eOrientation As Orientation, ByVal lListSize As Integer)
+        m_eViewerMode = eMode
+        SplitContainer1.Panel2Collapsed = False
+        SplitContainer1.Orientation = eOrientation
+        SplitContainer1.SplitterDistance = Math.Max(lListSize, SplitContainer1.Panel1MinSize)
+    End Sub
+
+    Private Sub lvwDocuments_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwDocuments.SelectedIndexChanged
+        If lvwDocuments.SelectedIndices.Count = 1 AndAlso lvwDocuments.SelectedIndices(0) <> m_DocIndex Then
+            ShowDocument(lvwDocuments.SelectedIndices(0))
+        End If
+    End Sub
+
+    Private Sub ctlTrainsetFolder_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        modColorLabel.RefreshUltraLabel(lblHeader)
+    End Sub
+
+    Private Sub CtlDocEditor1_DisplayModeChanged(ByVal NewDisplayMode As eDisplayMode) Handles CtlDocEditor1.DisplayModeChanged
+        RaiseEvent DisplayModeChanged(NewDisplayMode)
+    End Sub
+
+    Private Sub CtlDocEditor1_PageNrChanged(ByVal PageNr As Integer, ByVal AllowPrev As Boolean, ByVal AllowNext As Boolean, ByVal AllowFirst As Boolean, ByVal AllowLast As Boolean) Handles CtlDocEditor1.PageNrChanged
+        RaiseEvent PageNrChanged(PageNr, AllowPrev, AllowNext, AllowFirst, AllowLast)
     End Sub
 #End Region
 
 #Region "IDocViewer"
     Public Property DisplayMode() As eDisplayMode Implements IDocViewer.DisplayMode
         Get
-            Return m_eDisplayMode
+            Return CtlDocEditor1.DisplayMode
         End Get
         Set(ByVal Value As eDisplayMode)
-            m_eDisplayMode = Value
+            CtlDocEditor1.DisplayMode = Value
         End Set
     End Property
 
     Public Function GetCurrentPage() As Integer Implements IDocViewer.GetCurrentPage
-        Return 0
+        Return CtlDocEditor1.GetCurrentPage()
     End Function
 
     Public Function GetPageCount() As Integer Implements IDocViewer.GetPageCount
-        Return 0
+        Return CtlDocEditor1.GetPageCount()
     End Function
 
     Public Sub GotoNextPage() Implements IDocViewer.GotoNextPage
+        CtlDocEditor1.GotoNextPage()
     End Sub
 
     Public Sub GotoPrevPage() Implements IDocViewer.GotoPrevPage
+        CtlDocEditor1.GotoPrevPage()
     End Sub
 
     Public Sub ZoomIn() Implements IDocViewer.ZoomIn
+        CtlDocEditor1.ZoomIn()
     End Sub
 
     Public Sub ZoomOut() Implements IDocViewer.ZoomOut
+        CtlDocEditor1.ZoomOut()
     End Sub
 
     Public Sub SetBestFit() Implements IDocViewer.SetBestFit
+        CtlDocEditor1.SetBestFit()
     End Sub
 #End Region
 
 #Region "IDocFolder"
+    ''' <summary>
+    ''' A document node holding the current document, or Nothing when there is none.
+    ''' </summary>
     Public Function GetCurrentDocNode() As CscDocNode Implements IDocFolder.GetCurrentDocNode
-        Return Nothing
+        If m_oXDoc Is Nothing Then Return Nothing
+        Dim oDocNode As New CscDocNode
+        oDocNode.Representations.Append(New CscXDocNode With {.XDoc = m_oXDoc})
+        Return oDocNode
     End Function
 
     Public Function GetCurrentDocIndex() As Integer Implements IDocFolder.GetCurrentDocIndex
-        Return -1
+        Return m_DocIndex
     End Function
 
     Public Function GetDocCount() As Integer Implements IDocFolder.GetDocCount
-        Return 0
+        Return lvwDocuments.Items.Count
     End Function
 
     Public Sub GotoNextDoc() Implements IDocFolder.GotoNextDoc
+        If m_DocIndex < lvwDocuments.Items.Count - 1 Then ShowDocument(m_DocIndex + 1)
     End Sub
 
     Public Sub GotoPrevDoc() Implements IDocFolder.GotoPrevDoc
+        If m_DocIndex > 0 Then ShowDocument(m_DocIndex - 1)
     End Sub
 
     Public Function GetCurrentXDocFilename() As String Implements IDocFolder.GetCurrentXDocFilename
-        Return ""
+        Return If(m_DocIndex < 0, "", CStr(lvwDocuments.Items(m_DocIndex).Tag))
     End Function
 #End Region
 

@@ -385,28 +385,4 @@ Namespace Cascade.Project
         Inherits CscKnowledgeBaseInfo
     End Class
 
-    ''' <summary>
-    ''' The project library's name for the engine's document (Galtarix.Cascade.XDoc.CscXDocument is
-    ''' this document). It sits in a module so that files importing both namespaces find the XDoc
-    ''' one under the plain name.
-    ''' </summary>
-    Public Module modProjectXDoc
-        Public Class CscXDocument
-            Public Property FileName() As String = ""
-            Public Property ClassificationResult() As CscResult
-            Public ReadOnly Property Fields() As New XDoc.CscXDocFields
-            Public ReadOnly Property Representations() As New CscList(Of XDoc.CscXDocRepresentation)
-            Public ReadOnly Property Words() As New CscList(Of XDoc.CscXDocWord)
-            Public ReadOnly Property CDoc() As New XDoc.CscCDoc
-
-            Public Sub Load(ByVal sFilename As String)
-                Throw New NotImplementedException()
-            End Sub
-
-            Public Sub Save()
-                Throw New NotImplementedException()
-            End Sub
-        End Class
-    End Module
-
 End Namespace

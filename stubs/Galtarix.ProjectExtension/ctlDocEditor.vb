@@ -1,5 +1,11 @@
 ' Stand-in for the maker's document editor control (Galtarix.ProjectExtension.ctlDocEditor): a
 ' viewer of a document's pages and fields. Not the maker's library.
+'
+' The fields are listed by name and text beside the current page's image, which is shown to fit
+' until zoomed. The display mode marks the listed fields that have a place on the page: TRAINING
+' outlines them, UnderLine underlines them, BackColor shades them, NONE marks nothing. With field
+' editing allowed the texts can be changed; a changed document raises XDocChanged before the editor
+' lets it go, and is saved when the handler asks for it.
 Imports Galtarix.Locator
 
 Public Class ctlDocEditor
@@ -9,6 +15,18 @@ Public Class ctlDocEditor
     Public Event DisplayModeChanged(ByVal NewDisplayMode As eDisplayMode) Implements IDocViewer.DisplayModeChanged
     Public Event PageNrChanged(ByVal PageNr As Integer, ByVal AllowPrev As Boolean, ByVal AllowNext As Boolean, ByVal AllowFirst As Boolean, ByVal AllowLast As Boolean) Implements IDocViewer.PageNrChanged
     Public Event XDocChanged(ByRef bSaveChanges As Boolean)
+
+    Private Const ZOOM_STEP As Double = 1.25
+
+    Private ReadOnly m_oFieldGrid As New DataGridView With {.Dock = DockStyle.Left, .Width = 200, .AllowUserToAddRows = False,
+        .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+    Private ReadOnly m_oPagePanel As New Panel With {.Dock = DockStyle.Fill, .AutoScroll = True, .BackColor = Color.DarkGray}
+    Private ReadOnly m_oPageBox As New PictureBox With {.SizeMode = PictureBoxSizeMode.StretchImage, .Location = New Point(2, 2)}
+    Private m_oShownFields As CscXDocFields
+    Private m_dZoom As Double = 1
+    Private m_bBestFit As Boolean = True
+    Private m_bFillingFields As Boolean
+    Private m_bXDocChanged As Boolean
 
     Private m_eDisplayMode As eDisplayMode
     Private m_lCurrentPage As Integer
@@ -33,8 +51,33 @@ Public Class ctlDocEditor
     Public Property ShowAllAlternatives() As Boolean
     Public Property ViewerPanToField() As Boolean
     Public Property ViewerSelectField() As Boolean
-    Public Property WidthFieldTree() As Short
     Public ReadOnly Property XDocument() As CscXDocument
+
+    Public Sub New()
+        m_oFieldGrid.Columns.Add("Name", "Field")
+        m_oFieldGrid.Columns.Add("Text", "Value")
+        m_oFieldGrid.Columns(0).ReadOnly = True
+        m_oFieldGrid.Columns(1).ReadOnly = True
+        m_oPagePanel.Controls.Add(m_oPageBox)
+        Controls.Add(m_oPagePanel)
+        Controls.Add(New Splitter With {.Dock = DockStyle.Left})
+        Controls.Add(m_oFieldGrid)
+        AddHandler m_oPageBox.Paint, AddressOf PageBox_Paint
+        AddHandler m_oPagePanel.Resize, Sub() LayoutPage()
+        AddHandler m_oFieldGrid.CellValueChanged, AddressOf FieldGrid_CellValueChanged
+    End Sub
+
+    ''' <summary>
+    ''' The width of the field list.
+    ''' </summary>
+    Public Property WidthFieldTree() As Short
+        Get
+            Return CShort(m_oFieldGrid.Width)
+        End Get
+        Set(ByVal value As Short)
+            m_oFieldGrid.Width = value
+        End Set
+    End Property
 
     Public Property DisplayMode() As eDisplayMode Implements IDocViewer.DisplayMode
         Get
@@ -43,6 +86,7 @@ Public Class ctlDocEditor
         Set(ByVal value As eDisplayMode)
             If value = m_eDisplayMode Then Return
             m_eDisplayMode = value
+            m_oPageBox.Invalidate()
             RaiseEvent DisplayModeChanged(value)
         End Set
     End Property
@@ -55,10 +99,10 @@ Public Class ctlDocEditor
         m_oProject = oProject
         m_oClass = oClass
         m_bShowXDocFieldButton = bShowXDocFieldButton
-        m_bAllowFieldEditing = bAllowFieldEditing
         m_oTrainingDialog = oTrainingDialog
         m_bNonTrainableFieldsInactive = False
         Clear()
+        SetAllowFieldEditing(bAllowFieldEditing)
     End Sub
 
     Public Sub SetViewerObserver(ByVal oViewerObserver As Object, ByVal bEnable As Boolean)
@@ -71,6 +115,7 @@ Public Class ctlDocEditor
 
     Public Sub SetAllowFieldEditing(ByVal bAllow As Boolean)
         m_bAllowFieldEditing = bAllow
+        m_oFieldGrid.Columns(1).ReadOnly = Not bAllow
     End Sub
 
     ''' <summary>
@@ -80,28 +125,37 @@ Public Class ctlDocEditor
         m_bNonTrainableFieldsInactive = True
     End Sub
 
+    ''' <summary>
+    ''' Shows the document's first page and its fields; Nothing shows no document.
+    ''' </summary>
     Public Sub DisplayDocument(ByVal oXDoc As CscXDocument)
-        Throw New NotImplementedException()
+        If oXDoc IsNot XDocument Then LeaveDocument()
+        _XDocument = oXDoc
+        ShowFields(If(oXDoc Is Nothing, Nothing, oXDoc.Fields))
+        ShowPage(0)
     End Sub
 
+    ''' <summary>
+    ''' Lists the given fields (results of the shown document) in place of the document's own.
+    ''' </summary>
     Public Sub DisplayXDocFieldResults(ByVal oFields As XDocFields)
-        Throw New NotImplementedException()
+        ShowFields(oFields.XDocFields)
     End Sub
 
     Public Sub RefreshFields(ByVal eMode As eDisplayMode)
-        Throw New NotImplementedException()
+        DisplayMode = eMode
+        ShowFields(m_oShownFields)
     End Sub
 
     Public Sub RefreshTableLabels()
-        Throw New NotImplementedException()
+        ShowFields(m_oShownFields)
     End Sub
 
     ''' <summary>
     ''' Shows no document.
     ''' </summary>
     Public Sub Clear()
-        _XDocument = Nothing
-        m_lCurrentPage = 0
+        DisplayDocument(Nothing)
     End Sub
 
     Public Function GetCurrentPage() As Integer Implements IDocViewer.GetCurrentPage
@@ -113,22 +167,92 @@ Public Class ctlDocEditor
     End Function
 
     Public Sub GotoPrevPage() Implements IDocViewer.GotoPrevPage
-        Throw New NotImplementedException()
+        If m_lCurrentPage > 0 Then ShowPage(m_lCurrentPage - 1)
     End Sub
 
     Public Sub GotoNextPage() Implements IDocViewer.GotoNextPage
-        Throw New NotImplementedException()
+        If m_lCurrentPage < GetPageCount() - 1 Then ShowPage(m_lCurrentPage + 1)
     End Sub
 
     Public Sub ZoomIn() Implements IDocViewer.ZoomIn
-        Throw New NotImplementedException()
+        m_bBestFit = False
+        m_dZoom *= ZOOM_STEP
+        LayoutPage()
     End Sub
 
     Public Sub ZoomOut() Implements IDocViewer.ZoomOut
-        Throw New NotImplementedException()
+        m_bBestFit = False
+        m_dZoom /= ZOOM_STEP
+        LayoutPage()
     End Sub
 
     Public Sub SetBestFit() Implements IDocViewer.SetBestFit
-        Throw New NotImplementedException()
+        m_bBestFit = True
+        LayoutPage()
+    End Sub
+
+    ''' <summary>
+    ''' A changed document is offered for saving before the editor lets it go.
+    ''' </summary>
+    Private Sub LeaveDocument()
+        If m_bXDocChanged AndAlso XDocument IsNot Nothing Then
+            Dim bSaveChanges As Boolean
+            RaiseEvent XDocChanged(bSaveChanges)
+            If bSaveChanges Then XDocument.Save()
+        End If
+        m_bXDocChanged = False
+    End Sub
+
+    Private Sub ShowPage(ByVal lPage As Integer)
+        Dim lLast As Integer = GetPageCount() - 1
+        m_lCurrentPage = lPage
+        m_oPageBox.Image = If(lPage <= lLast, XDocument.CDoc.Pages(lPage).GetImage(), Nothing)
+        LayoutPage()
+        RaiseEvent PageNrChanged(lPage, lPage > 0, lPage < lLast, lPage > 0, lPage < lLast)
+    End Sub
+
+    Private Sub LayoutPage()
+        Dim oImage As Image = m_oPageBox.Image
+        If oImage Is Nothing Then
+            m_oPageBox.Size = Size.Empty
+            Return
+        End If
+        If m_bBestFit Then m_dZoom = Math.Min((m_oPagePanel.ClientSize.Width - 4) / oImage.Width, (m_oPagePanel.ClientSize.Height - 4) / oImage.Height)
+        m_dZoom = Math.Max(m_dZoom, 0.05)
+        m_oPageBox.Size = New Size(CInt(oImage.Width * m_dZoom), CInt(oImage.Height * m_dZoom))
+        m_oPageBox.Invalidate()
+    End Sub
+
+    Private Sub ShowFields(ByVal oFields As CscXDocFields)
+        m_oShownFields = oFields
+        m_bFillingFields = True
+        m_oFieldGrid.Rows.Clear()
+        For Each oField As CscXDocField In If(oFields, New CscXDocFields)
+            m_oFieldGrid.Rows(m_oFieldGrid.Rows.Add(oField.Name, oField.Text)).Tag = oField
+        Next
+        m_bFillingFields = False
+        m_oPageBox.Invalidate()
+    End Sub
+
+    Private Sub FieldGrid_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+        If m_bFillingFields OrElse e.RowIndex < 0 Then Return
+        CType(m_oFieldGrid.Rows(e.RowIndex).Tag, CscXDocField).Text = CStr(m_oFieldGrid.Rows(e.RowIndex).Cells(1).Value & "")
+        m_bXDocChanged = True
+        m_oPageBox.Invalidate()
+    End Sub
+
+    Private Sub PageBox_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+        If m_oShownFields Is Nothing OrElse m_eDisplayMode = eDisplayMode.NONE Then Return
+        Using oPen As New Pen(Color.Red, 2), oBrush As New SolidBrush(Color.FromArgb(80, Color.Yellow))
+            For Each oField As CscXDocField In m_oShownFields
+                If oField.PageIndex <> m_lCurrentPage Then Continue For
+                Dim oBox As New Rectangle(CInt(oField.Left * m_dZoom), CInt(oField.Top * m_dZoom), CInt(oField.Width * m_dZoom), CInt(oField.Height * m_dZoom))
+                Select Case m_eDisplayMode
+                    Case eDisplayMode.UnderLine : e.Graphics.DrawLine(oPen, oBox.Left, oBox.Bottom, oBox.Right, oBox.Bottom)
+                    Case eDisplayMode.BackColor : e.Graphics.FillRectangle(oBrush, oBox)
+                    Case Else : e.Graphics.DrawRectangle(oPen, oBox)
+                End Select
+            Next
+        End Using
     End Sub
 End Class
