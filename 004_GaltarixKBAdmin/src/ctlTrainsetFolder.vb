@@ -145,7 +145,8 @@ Public Class ctlTrainsetFolder
 
     ''' <summary>
     ''' Makes the document at lIndex (-1: none) the current one and shows it in the viewer; the
-    ''' images of the one shown before are freed.
+    ''' images of the one shown before are freed. A document that cannot be shown leaves the
+    ''' viewer empty.
     ''' </summary>
     Private Sub ShowDocument(ByVal lIndex As Integer)
         Dim oPrevXDoc As Galtarix.Cascade.XDoc.CscXDocument = m_oXDoc
@@ -161,6 +162,8 @@ Public Class ctlTrainsetFolder
                 CtlDocEditor1.DisplayDocument(m_oXDoc)
             Catch ex As Exception
                 dlgErrorMessage.ShowErrorEx(ex, "", String.Format(m_oResMgr.GetString("ErrorLoadingXDoc"), lvwDocuments.Items(lIndex).Text), False)
+                m_oXDoc = Nothing
+                CtlDocEditor1.Clear()
             End Try
         Else
             CtlDocEditor1.DisplayDocument(Nothing)

@@ -206,6 +206,7 @@ Public Class ctlDocEditor
     Private Sub ShowPage(ByVal lPage As Integer)
         Dim lLast As Integer = GetPageCount() - 1
         m_lCurrentPage = lPage
+        m_oPageBox.Image = Nothing
         m_oPageBox.Image = If(lPage <= lLast, XDocument.CDoc.Pages(lPage).GetImage(), Nothing)
         LayoutPage()
         RaiseEvent PageNrChanged(lPage, lPage > 0, lPage < lLast, lPage > 0, lPage < lLast)
