@@ -124,7 +124,7 @@ Namespace Cascade.Project
             Next
             Dim oRegistry As New CscExtractionMethodRegistry
             For Each oElement As XElement In oRoot.<Class>
-                Dim oClass As New CscClass With {.ID = CInt(Val(oElement.@ID)), .Name = oElement.@Name & "", .DefaultTrainingFolder = oElement.@DefaultTrainingFolder & ""}
+                Dim oClass As New CscClass With {.ID = CInt(Val(oElement.@ID)), .Name = oElement.@Name & "", .DefaultTrainingFolder = oElement.@DefaultTrainingFolder & "", .Project = Me}
                 For Each oField As XElement In oElement.<Field>
                     oClass.Fields.Add(New CscFieldDef With {.Name = oField.@Name & ""})
                 Next
@@ -242,6 +242,7 @@ Namespace Cascade.Project
     End Class
 
     Public Class CscClass
+        Public Property Project() As CscProject
         Public Property ID() As Integer
         Public Property Name() As String = ""
         Public Property DefaultTrainingFolder() As String = ""
@@ -364,9 +365,8 @@ Namespace Cascade.Project
         Public Property IsLicenseProtected() As Boolean
 
         ''' <summary>
-        ''' Reads a knowledge-base file of the stand-in, plain XML:
-        ''' &lt;KnowledgeBase Type="GerAmounts" Algorithm="General|Specific" Owner="" Description=""
-        ''' LicenseProtected="false"&gt; with one &lt;Sample/&gt; per trained document.
+        ''' Reads the head of a knowledge-base file of the stand-in (format at the top of
+        ''' KnowledgeBase.vb), its samples counted.
         ''' </summary>
         Public Sub LoadInfo(ByVal sFilename As String)
             Dim oRoot As XElement = XDocument.Load(sFilename).Root

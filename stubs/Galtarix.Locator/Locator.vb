@@ -2,6 +2,7 @@
 ' the viewer control interface, the table locator dialog and the knowledge-base licence dialogs,
 ' which always refuse. Not the maker's library.
 Imports System.IO
+Imports Galtarix.Cascade.InvoiceLoc
 Imports Galtarix.Cascade.XDoc
 
 Public Enum eHighlightMode
@@ -50,34 +51,111 @@ Public Module modExtrTrainSet
         Return IsTrainFolderExcluded(GetExtractionTrainingPath(oProject, oClass, sFolder))
     End Function
 
+    ''' <summary>
+    ''' Copies the document and its images into a folder, under names not taken there yet; returns
+    ''' the copy's file name. The document itself keeps its names.
+    ''' </summary>
     Public Function CopyXDocToFolder(ByVal oXDoc As CscXDocument, ByVal sTargetPath As String) As String
-        Throw New NotImplementedException()
+        Dim sFolder As String = Path.GetFullPath(sTargetPath)
+        Dim sFilename As String = oXDoc.FileName
+        Dim asSources As String() = (From s In oXDoc.CDoc.SourceFiles Select s.FileName).ToArray()
+        Directory.CreateDirectory(sFolder)
+        Try
+            For Each oSource As CscSourceFile In oXDoc.CDoc.SourceFiles
+                If Not File.Exists(oSource.FileName) Then Continue For
+                Dim sCopy As String = FreeName(Path.Combine(sFolder, Path.GetFileName(oSource.FileName)))
+                File.Copy(oSource.FileName, sCopy)
+                oSource.FileName = sCopy
+            Next
+            oXDoc.FileName = FreeName(Path.Combine(sFolder, Path.GetFileName(sFilename)))
+            oXDoc.Save()
+            Return oXDoc.FileName
+        Finally
+            oXDoc.FileName = sFilename
+            For i As Integer = 0 To asSources.Length - 1
+                oXDoc.CDoc.SourceFiles(i).FileName = asSources(i)
+            Next
+        End Try
     End Function
 
+    ''' <summary>
+    ''' The file name, or the first of name_1, name_2 … that is not taken.
+    ''' </summary>
+    Private Function FreeName(ByVal sFilename As String) As String
+        Dim sName As String = sFilename
+        Dim i As Integer = 0
+        Do While File.Exists(sName)
+            i += 1
+            sName = Path.Combine(Path.GetDirectoryName(sFilename), Path.GetFileNameWithoutExtension(sFilename) & "_" & i & Path.GetExtension(sFilename))
+        Loop
+        Return sName
+    End Function
+
+    ''' <summary>
+    ''' Copies the document into the class's default training folder; returns the copy's file name.
+    ''' </summary>
     Public Function CopyToTrainingSet(ByVal oXDoc As CscXDocument, ByVal oClass As CscClass, ByVal oProject As CscProject) As String
-        Throw New NotImplementedException()
+        Return CopyXDocToFolder(oXDoc, GetExtractionTrainingPath(oProject, oClass, oClass.DefaultTrainingFolder))
     End Function
 
+    ''' <summary>
+    ''' A document teaches its class when every field of the class is there with a value; sError
+    ''' says, one line each, which are missing or empty.
+    ''' </summary>
     Public Function ValidateSingleDocument(ByVal oXDoc As CscXDocument, ByVal oClass As CscClass, ByRef sError As String) As Boolean
-        Throw New NotImplementedException()
+        Dim oErrors As New List(Of String)
+        For Each oFieldDef As CscFieldDef In oClass.Fields
+            Dim oField As CscXDocField = oXDoc.Fields.ItemByName(oFieldDef.Name)
+            If oField Is Nothing Then
+                oErrors.Add("The field " & oFieldDef.Name & " is missing.")
+            ElseIf oField.Text.Trim() = "" Then
+                oErrors.Add("The field " & oFieldDef.Name & " is empty.")
+            End If
+        Next
+        sError = String.Join(vbCrLf, oErrors)
+        Return oErrors.Count = 0
     End Function
 
+    ''' <summary>
+    ''' A document's validation errors lie beside it, in a file of the same name ending in .err.
+    ''' </summary>
     Public Function GetValidationErrorFilename(ByVal sXDocFilename As String) As String
-        Throw New NotImplementedException()
+        Return Path.ChangeExtension(sXDocFilename, ".err")
     End Function
 
     Public Sub AppendValidationError(ByVal sXDocFilename As String, ByVal sError As String)
-        Throw New NotImplementedException()
+        File.AppendAllText(GetValidationErrorFilename(sXDocFilename), sError & vbCrLf, System.Text.Encoding.Unicode)
     End Sub
 
+    ''' <summary>
+    ''' Teaches the document to the knowledge bases its class's extraction methods use, in place of
+    ''' what it taught them before.
+    ''' </summary>
     Public Sub TrainSingleDocument(ByVal oXDoc As CscXDocument, ByVal oClass As CscClass)
-        Throw New NotImplementedException()
+        For Each oKnowledgeBase As CscKnowledgeBase In CscKnowledgeBase.OfClass(oClass, GetKnowledgeBaseFolder(oClass.Project))
+            oKnowledgeBase.Learn(oXDoc, oClass)
+            oKnowledgeBase.Save()
+        Next
     End Sub
 End Module
 
 Public Module modOnlineTraining
+    ''' <summary>
+    ''' Gives each field of the class that has a value but no place on a page the place where the
+    ''' value stands among the document's words, when it is found there.
+    ''' </summary>
     Public Sub SetupTrainingSubfields(ByVal oXDoc As CscXDocument, ByVal oClass As CscClass, ByVal oProject As CscProject)
-        Throw New NotImplementedException()
+        For Each oFieldDef As CscFieldDef In oClass.Fields
+            Dim oField As CscXDocField = oXDoc.Fields.ItemByName(oFieldDef.Name)
+            If oField Is Nothing OrElse oField.PageIndex >= 0 Then Continue For
+            Dim oPlace As CscXDocArea = CscKnowledgeBase.PlaceOf(oXDoc, oField)
+            If oPlace Is Nothing Then Continue For
+            oField.PageIndex = oPlace.PageIndex
+            oField.Left = oPlace.Left
+            oField.Top = oPlace.Top
+            oField.Width = oPlace.Width
+            oField.Height = oPlace.Height
+        Next
     End Sub
 End Module
 

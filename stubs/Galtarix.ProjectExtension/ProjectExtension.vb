@@ -81,21 +81,40 @@ Public Module modMain
     End Function
 End Module
 
+''' <summary>
+''' Training of the extraction classes: a batch over a class's training documents replaces what the
+''' class taught its knowledge bases (the engine's knowledge-base files) once it is stopped; a batch
+''' left unstopped changes nothing.
+''' </summary>
 Public Module modInvoiceTraining
+    Private ReadOnly m_oBatches As New Dictionary(Of CscClass, List(Of CscKnowledgeBase))
+
+    ''' <summary>
+    ''' True when the document holds every field of the class.
+    ''' </summary>
     Public Function CheckFieldsOfClass(ByVal oXDoc As CscXDocument, ByVal oClass As CscClass) As Boolean
-        Throw New NotImplementedException()
+        Return oClass.Fields.All(Function(f) oXDoc.Fields.Exists(f.Name))
     End Function
 
     Public Sub StartBatchTraining(ByVal oClass As CscClass)
-        Throw New NotImplementedException()
+        Dim oKnowledgeBases As List(Of CscKnowledgeBase) = CscKnowledgeBase.OfClass(oClass, Galtarix.Locator.modExtrTrainSet.GetKnowledgeBaseFolder(oClass.Project))
+        For Each oKnowledgeBase As CscKnowledgeBase In oKnowledgeBases
+            oKnowledgeBase.Forget(oClass.Name)
+        Next
+        m_oBatches(oClass) = oKnowledgeBases
     End Sub
 
     Public Sub TrainBatchDocument(ByVal oXDoc As CscXDocument, ByVal oClass As CscClass)
-        Throw New NotImplementedException()
+        For Each oKnowledgeBase As CscKnowledgeBase In m_oBatches(oClass)
+            oKnowledgeBase.Learn(oXDoc, oClass)
+        Next
     End Sub
 
     Public Sub StopBatchTraining(ByVal oClass As CscClass)
-        Throw New NotImplementedException()
+        For Each oKnowledgeBase As CscKnowledgeBase In m_oBatches(oClass)
+            oKnowledgeBase.Save()
+        Next
+        m_oBatches.Remove(oClass)
     End Sub
 End Module
 
