@@ -305,6 +305,7 @@ Public Class ctlKnowledgeBaseExBarCtrl
     e.Item.Key = GetTrainFolderKey(e.Item.Text)
     ' Re-checking the item refreshes the details and tasks for the renamed folder, whether or not
     ' the rename was accepted.
+    e.Item.Checked = False
     e.Item.Checked = True
   End Sub
 
@@ -587,7 +588,7 @@ Public Class ctlKnowledgeBaseExBarCtrl
     If Not m_oCheckedItem Is Nothing Then
       sCheckedTrnSet = m_oCheckedItem.Key
     Else
-      sCheckedTrnSet = DEFAULT_TRAINFOLDER
+      sCheckedTrnSet = GetTrainFolderKey(DEFAULT_TRAINFOLDER)
     End If
 
     ' Rebuilding checks the KnowledgeBases item; the check below then restores the previous
@@ -595,7 +596,7 @@ Public Class ctlKnowledgeBaseExBarCtrl
     InitializeTrainingSet(m_oProject, m_oClass)
 
     If uebKnowledge.Groups("KnowledgeGroups").Items.Exists(sCheckedTrnSet) = False Then
-      sCheckedTrnSet = DEFAULT_TRAINFOLDER
+      sCheckedTrnSet = GetTrainFolderKey(DEFAULT_TRAINFOLDER)
     End If
 
     uebKnowledge.Groups("KnowledgeGroups").Items(sCheckedTrnSet).Checked = True

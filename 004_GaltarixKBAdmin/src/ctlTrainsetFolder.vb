@@ -76,13 +76,38 @@ Public Class ctlTrainsetFolder
         End Get
     End Property
 
+    ''' <summary>
+    ''' Hands the current document to the main window's edit dialog, then lists the folder again on
+    ''' the document the dialog ended on, or in the place of a deleted one.
+    ''' </summary>
     Public Sub OnEditCurrentDocument()
+        Dim eResult As dlgEditDocument.eEditResult = dlgEditDocument.eEditResult.CancelSingleDocument
+        If m_oXDoc Is Nothing Then Return
+        RaiseEvent OnEditDocument(m_oXDoc, eResult)
+        FillDocumentList(GetCurrentXDocFilename(), m_DocIndex)
     End Sub
 
+    ''' <summary>
+    ''' Moves the current document into another training folder of the class, chosen by the user;
+    ''' the main window moves it.
+    ''' </summary>
     Public Sub OnMoveCurrentDocument()
+        If m_oXDoc Is Nothing Then Return
+        Dim sTargetFolder As String = AskTargetFolder()
+        If sTargetFolder Is Nothing Then Return
+        RaiseEvent MoveSelectedDocuments(New String() {GetCurrentXDocFilename()}, sTargetFolder)
+        FillDocumentList("", m_DocIndex)
     End Sub
 
+    ''' <summary>
+    ''' Deletes the current document with its images, after asking.
+    ''' </summary>
     Public Sub OnDeleteCurrentDocument()
+        If m_oXDoc Is Nothing Then Return
+        If MessageBox.Show(String.Format(m_oResMgr.GetString("AskDeleteDocument"), lvwDocuments.Items(m_DocIndex).Text), m_IOEM.MsgBoxTitle, _
+                           MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Return
+        modFiles.DeleteXDoc(m_oXDoc)
+        FillDocumentList("", m_DocIndex)
     End Sub
 
     Public Sub SetViewerRight()
@@ -103,9 +128,11 @@ Public Class ctlTrainsetFolder
     End Function
 
     ''' <summary>
-    ''' Lists the folder again, staying on the current document while it is there.
+    ''' Lists the folder again, staying on the current document while it is there; nothing while no
+    ''' folder is shown.
     ''' </summary>
     Public Shadows Sub Refresh() Implements IRefresh.Refresh
+        If m_oProject Is Nothing Then Return
         FillDocumentList(GetCurrentXDocFilename())
     End Sub
 #End Region
@@ -113,9 +140,9 @@ Public Class ctlTrainsetFolder
 #Region "private"
     ''' <summary>
     ''' Lists the folder's documents by name, raises DocumentCountChanged (-1 for a missing folder)
-    ''' and shows the document sSelect, else the first one.
+    ''' and shows the document sSelect, else the one at lIndex or the last one before it.
     ''' </summary>
-    Private Sub FillDocumentList(ByVal sSelect As String)
+    Private Sub FillDocumentList(ByVal sSelect As String, Optional ByVal lIndex As Integer = 0)
         Dim oFolder As New DirectoryInfo(m_sFolderPath)
         Dim aFiles() As FileInfo = {}
         Dim lSelect As Integer
@@ -138,7 +165,8 @@ Public Class ctlTrainsetFolder
         lvwDocuments.EndUpdate()
         RaiseEvent DocumentCountChanged(m_sTrainingFolder, If(oFolder.Exists, aFiles.Length, -1))
 
-        lSelect = Math.Max(Array.FindIndex(aFiles, Function(f) f.FullName = sSelect), 0)
+        lSelect = Array.FindIndex(aFiles, Function(f) f.FullName = sSelect)
+        If lSelect < 0 Then lSelect = Math.Max(Math.Min(lIndex, aFiles.Length - 1), 0)
         ShowDocument(If(aFiles.Length > 0, lSelect, -1))
         RaiseEvent OnSetStatusInfo("")
     End Sub
@@ -172,6 +200,38 @@ Public Class ctlTrainsetFolder
 
         RaiseEvent CurrentDocumentChanged(m_DocIndex, m_DocIndex > 0, m_DocIndex < lvwDocuments.Items.Count - 1)
     End Sub
+
+    ''' <summary>
+    ''' Asks for one of the class's other training folders ("" is the default one); Nothing when
+    ''' there is none or the user cancels.
+    ''' </summary>
+    Private Function AskTargetFolder() As String
+        Dim oFolders As New List(Of String) From {""}
+        oFolders.AddRange(From d In New DirectoryInfo(GetExtractionTrainingPath(m_oProject, m_oExtrTrainClass, "")).GetDirectories() Select d.Name)
+        oFolders.Remove(m_sTrainingFolder)
+        If oFolders.Count = 0 Then
+            MessageBox.Show(m_oResMgr.GetString("InfoNoOtherTrainingFolder"), m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return Nothing
+        End If
+
+        Using dlgFolder As New Form With {.Text = m_oResMgr.GetString("TitleMoveDocument"), .FormBorderStyle = FormBorderStyle.FixedDialog, _
+                                          .StartPosition = FormStartPosition.CenterParent, .MinimizeBox = False, .MaximizeBox = False, _
+                                          .ShowInTaskbar = False, .ClientSize = New Size(320, 240)}
+            Dim lstFolders As New ListBox With {.Dock = DockStyle.Fill, .IntegralHeight = False}
+            Dim btnOK As New Button With {.Text = "OK", .DialogResult = DialogResult.OK, .Dock = DockStyle.Right}
+            Dim btnCancel As New Button With {.Text = m_oResMgr.GetString("ButtonCancel"), .DialogResult = DialogResult.Cancel, .Dock = DockStyle.Right}
+            Dim pnlButtons As New Panel With {.Dock = DockStyle.Bottom, .Height = 30, .Padding = New Padding(4)}
+            lstFolders.Items.AddRange((From s In oFolders Select If(s = "", m_oResMgr.GetString("DefaultTrainingFolder"), s)).ToArray())
+            lstFolders.SelectedIndex = 0
+            pnlButtons.Controls.AddRange(New Control() {btnOK, btnCancel})
+            dlgFolder.Controls.AddRange(New Control() {lstFolders, pnlButtons, New Label With {.Text = m_oResMgr.GetString("LabelMoveDocument"), .Dock = DockStyle.Top}})
+            dlgFolder.AcceptButton = btnOK
+            dlgFolder.CancelButton = btnCancel
+            AddHandler lstFolders.DoubleClick, Sub() dlgFolder.DialogResult = DialogResult.OK
+            If dlgFolder.ShowDialog(Me) <> DialogResult.OK Then Return Nothing
+            Return oFolders(lstFolders.SelectedIndex)
+        End Using
+    End Function
 
     Private Sub SetViewerMode(ByVal eMode As eViewerMode, ByVal eOrientation As Orientation, ByVal lListSize As Integer)
         m_eViewerMode = eMode

@@ -147,8 +147,8 @@ Friend Class dlgProgress
             oXDoc.CDoc.UnloadImages()
             oXDoc = Nothing
 
-            Me.UltraProgressBar1.Value = CInt(lDocIndex)
-            Me.lblCount.Text = lDocIndex & " / " & lDocCount
+            Me.UltraProgressBar1.Value = CInt(lDocIndex + 1)
+            Me.lblCount.Text = lDocIndex + 1 & " / " & lDocCount
 
             Application.DoEvents()
             If Me.m_bCancel Then Exit Sub

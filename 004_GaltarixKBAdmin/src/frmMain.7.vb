@@ -227,6 +227,7 @@ Partial Public Class frmMain
         fDlg.TrainAll(m_oProject, sInstanceTitle, Nothing, Me)
         ' The folder is refreshed after training so that it shows the new document states.
         Me.CtlTrainsetFolder1.Refresh()
+        Me.CtlKnowledgeBaseDef1.InitializeKnowledgeBaseList(m_oProject, m_oProjectExt, CtlKnowledgeBaseExBarCtrl1, m_oExtrTrainClass)
 
         Me.ProjectModified(True)
 
