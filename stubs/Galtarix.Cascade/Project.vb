@@ -8,6 +8,8 @@
 '     <TableModel Name="LineItems"/>
 '     <Class ID="1" Name="Invoice" Base="true" DefaultTrainingFolder="">   Base: a base class
 '       <Field Name="Total"/>
+'       <Field Name="Items" TableModel="LineItems" Locator="Items"/>   a table field: its table model and
+'       <Locator Name="Items" Method="Tables"/>              the locator (method Tables) that trains it
 '       <Locator Name="Amounts" Method="GerAmounts" Derived="false">      Method: an extraction
 '         <KnowledgeBase Name="amounts.kba"/>    method's type key (GerAmounts, GerDates, GerOrder of
 '       </Locator>                               Cascade.InvoiceLoc: knowledge bases it uses); none
@@ -126,7 +128,7 @@ Namespace Cascade.Project
             For Each oElement As XElement In oRoot.<Class>
                 Dim oClass As New CscClass With {.ID = CInt(Val(oElement.@ID)), .Name = oElement.@Name & "", .DefaultTrainingFolder = oElement.@DefaultTrainingFolder & ""}
                 For Each oField As XElement In oElement.<Field>
-                    oClass.Fields.Add(New CscFieldDef With {.Name = oField.@Name & ""})
+                    oClass.Fields.Add(New CscFieldDef With {.Name = oField.@Name & "", .TableModel = oField.@TableModel & "", .Locator = oField.@Locator & ""})
                 Next
                 For Each oLocElement As XElement In oElement.<Locator>
                     Dim oLocator As New CscLocatorDef With {.Name = oLocElement.@Name & "", .Derived = Flag(oLocElement.@Derived)}
@@ -161,7 +163,8 @@ Namespace Cascade.Project
             For Each oClass As CscClass In m_Classes
                 Dim oElement = <Class ID=<%= oClass.ID %> Name=<%= oClass.Name %> Base=<%= BaseClasses.Contains(oClass) %>
                                    DefaultTrainingFolder=<%= oClass.DefaultTrainingFolder %>>
-                                   <%= From oField In oClass.Fields Select <Field Name=<%= oField.Name %>/> %>
+                                   <%= From oField In oClass.Fields Select <Field Name=<%= oField.Name %> TableModel=<%= If(oField.TableModel = "", Nothing, oField.TableModel) %>
+                                                                                 Locator=<%= If(oField.Locator = "", Nothing, oField.Locator) %>/> %>
                                </Class>
                 For Each oLocator As CscLocatorDef In oClass.Locators
                     Dim oLocElement = <Locator Name=<%= oLocator.Name %> Derived=<%= oLocator.Derived %>/>
@@ -259,6 +262,8 @@ Namespace Cascade.Project
 
     Public Class CscFieldDef
         Public Property Name() As String = ""
+        Public Property TableModel() As String = ""
+        Public Property Locator() As String = ""
     End Class
 
     Public Interface ICscExtractionMethod
@@ -271,9 +276,23 @@ Namespace Cascade.Project
                 Case "GerAmounts" : Return New InvoiceLoc.CscGerAmountExtraction()
                 Case "GerDates" : Return New InvoiceLoc.CscGerDatesExtraction()
                 Case "GerOrder" : Return New InvoiceLoc.CscGerOrderExtraction()
+                Case "Tables" : Return New CscTableExtraction()
             End Select
             Throw New ArgumentException("The engine has no extraction method " & sTypeKey & ".")
         End Function
+    End Class
+
+    ''' <summary>
+    ''' The table extraction method: it finds a table field's rows and columns.
+    ''' </summary>
+    Public Class CscTableExtraction
+        Implements ICscExtractionMethod
+
+        Public ReadOnly Property Name() As String Implements ICscExtractionMethod.Name
+            Get
+                Return "Tables"
+            End Get
+        End Property
     End Class
 
     Public Class CscLocatorDef

@@ -9,6 +9,10 @@
 '       <Word Text="Total" Page="0" Left="40" Top="400" Width="90" Height="20"/>   and box in pixels
 '     </Representation>
 '     <Field Name="Total" Text="12.50" Page="0" Left="200" Top="400" Width="80" Height="20"/>
+'     <Field Name="Items">                            a table field: its columns, then its rows, each
+'       <Column Name="Description"/><Column Name="Amount"/>          with a cell per column
+'       <Row><Cell Text="Pens"/><Cell Text="2.50"/></Row>
+'     </Field>
 '     <Class ID="2"/>                                 the classification result: the final classes
 '   </XDocument>
 ' Page and box may be left out (no place on a page). AppendFile adds an image and one page per frame
@@ -70,7 +74,10 @@ Namespace Cascade.Project
                     Representations.Add(oRepresentation)
                 Next
                 For Each oElement As XElement In oRoot.<Field>
-                    ReadArea(Fields.Create(oElement.@Name & ""), oElement).Text = oElement.@Text & ""
+                    Dim oField As XDoc.CscXDocField = ReadArea(Fields.Create(oElement.@Name & ""), oElement)
+                    oField.Text = oElement.@Text & ""
+                    oField.Table.Columns.AddRange(From c In oElement.<Column> Select c.@Name & "")
+                    oField.Table.Rows.AddRange(From r In oElement.<Row> Select (From c In r.<Cell> Select c.@Text & "").ToList())
                 Next
                 If oRoot.<Class>.Any() Then
                     ClassificationResult = New CscResult
@@ -96,7 +103,10 @@ Namespace Cascade.Project
                     oRoot.Add(<Representation><%= From w In oRepresentation.Words Select WriteArea(<Word Text=<%= w.Text %>/>, w) %></Representation>)
                 Next
                 For Each oField As XDoc.CscXDocField In Fields
-                    oRoot.Add(WriteArea(<Field Name=<%= oField.Name %> Text=<%= oField.Text %>/>, oField))
+                    oRoot.Add(WriteArea(<Field Name=<%= oField.Name %> Text=<%= oField.Text %>>
+                                            <%= From c In oField.Table.Columns Select <Column Name=<%= c %>/> %>
+                                            <%= From r In oField.Table.Rows Select <Row><%= From c In r Select <Cell Text=<%= c %>/> %></Row> %>
+                                        </Field>, oField))
                 Next
                 If ClassificationResult IsNot Nothing Then
                     oRoot.Add(From lId In ClassificationResult.FinalClassIds Select <Class ID=<%= lId %>/>)
@@ -186,12 +196,30 @@ Namespace Cascade.XDoc
         End Sub
     End Class
 
+    ''' <summary>
+    ''' A field's table: the names of its columns and its rows, each a list of cell texts, one per
+    ''' column. A field without columns is no table.
+    ''' </summary>
     Public Class CscXDocTable
-        Public ReadOnly Property LineItemTemplate() As New CscXDocLineItemTemplate
+        Public ReadOnly Property Columns() As New List(Of String)
+        Public ReadOnly Property Rows() As New List(Of List(Of String))
+        Public ReadOnly Property LineItemTemplate() As CscXDocLineItemTemplate
+
+        Public Sub New()
+            LineItemTemplate = New CscXDocLineItemTemplate(Me)
+        End Sub
     End Class
 
+    ''' <summary>
+    ''' The line items that training takes from a table: those of the table it belongs to.
+    ''' </summary>
     Public Class CscXDocLineItemTemplate
         Public Property Initialized() As Boolean
+        Public ReadOnly Property Table() As CscXDocTable
+
+        Public Sub New(ByVal oTable As CscXDocTable)
+            Table = oTable
+        End Sub
     End Class
 
     Public Class CscXDocWord

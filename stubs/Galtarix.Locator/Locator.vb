@@ -107,17 +107,70 @@ Public Class dlgCreateKBLicense
 End Class
 
 Namespace Table
+    ''' <summary>
+    ''' The table locator dialog, shown beside its owner: the rows and columns of the document's
+    ''' table that the line-item template stands for, with editable cells. A changed cell raises
+    ''' Modified; the owner resets the viewer's display mode when the dialog closes.
+    ''' </summary>
     Public Class dlgLocTable
         Inherits Form
 
         Public Event Modified()
 
+        Private ReadOnly m_oGrid As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False,
+            .AllowUserToDeleteRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+        Private m_oTemplate As CscXDocLineItemTemplate
+        Private m_sFieldName As String
+        Private m_bFilling As Boolean
+
+        Public Sub New()
+            Size = New Drawing.Size(480, 300)
+            ShowInTaskbar = False
+            Controls.Add(m_oGrid)
+            AddHandler m_oGrid.CellValueChanged, AddressOf Grid_CellValueChanged
+            AddHandler FormClosing, Sub() m_oGrid.EndEdit()
+        End Sub
+
+        ''' <summary>
+        ''' Another document became the current one: its table of the same field is shown (none
+        ''' when it has no such field). Before training has started there is nothing to show.
+        ''' </summary>
         Public Sub SetDocNode(ByVal oDocNode As CscDocNode)
-            Throw New NotImplementedException()
+            If m_oTemplate Is Nothing Then Return
+            Dim oXDoc As CscXDocument = If(oDocNode Is Nothing OrElse oDocNode.Representations.Count = 0, Nothing, oDocNode.Representations(0).XDoc)
+            Dim oField As CscXDocField = If(oXDoc Is Nothing, Nothing, oXDoc.Fields.ItemByName(m_sFieldName))
+            ShowTable(If(oField Is Nothing, New CscXDocTable(), oField.Table).LineItemTemplate)
         End Sub
 
         Public Sub StartTraining(ByVal oTableModel As CscTableModel, ByVal oClass As CscClass, ByVal oXDoc As CscXDocument, ByVal oProject As CscProject, ByVal oTemplate As CscXDocLineItemTemplate, ByVal oLocDef As CscLocatorDef, ByVal lClassId As Integer, ByVal lLocId As Integer, ByVal oOwner As IWin32Window, ByVal oViewer As Galtarix.Shared.IDocViewer)
-            Throw New NotImplementedException()
+            m_sFieldName = (From f In oXDoc.Fields Where f.Table.LineItemTemplate Is oTemplate Select f.Name).FirstOrDefault()
+            Text = String.Format("Table locator {0} - {1} ({2})", If(oLocDef Is Nothing, "", oLocDef.Name), m_sFieldName, If(oTableModel Is Nothing, "", oTableModel.Name))
+            ShowTable(oTemplate)
+            Show(oOwner)
+        End Sub
+
+        Private Sub ShowTable(ByVal oTemplate As CscXDocLineItemTemplate)
+            m_oTemplate = oTemplate
+            m_bFilling = True
+            m_oGrid.Rows.Clear()
+            m_oGrid.Columns.Clear()
+            For Each sColumn As String In oTemplate.Table.Columns
+                m_oGrid.Columns.Add(sColumn, sColumn)
+            Next
+            For Each oRow As List(Of String) In oTemplate.Table.Rows
+                m_oGrid.Rows.Add(oRow.Take(m_oGrid.Columns.Count).ToArray())
+            Next
+            m_bFilling = False
+        End Sub
+
+        Private Sub Grid_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+            If m_bFilling OrElse e.RowIndex < 0 Then Return
+            Dim oRow As List(Of String) = m_oTemplate.Table.Rows(e.RowIndex)
+            Do While oRow.Count <= e.ColumnIndex
+                oRow.Add("")
+            Loop
+            oRow(e.ColumnIndex) = CStr(m_oGrid(e.ColumnIndex, e.RowIndex).Value & "")
+            RaiseEvent Modified()
         End Sub
     End Class
 End Namespace

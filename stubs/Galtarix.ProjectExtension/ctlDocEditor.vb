@@ -5,7 +5,9 @@
 ' until zoomed. The display mode marks the listed fields that have a place on the page: TRAINING
 ' outlines them, UnderLine underlines them, BackColor shades them, NONE marks nothing. With field
 ' editing allowed the texts can be changed; a changed document raises XDocChanged before the editor
-' lets it go, and is saved when the handler asks for it.
+' lets it go, and is saved when the handler asks for it. A table field lists its size; a double click
+' on it trains its table locator: the program, handed over as modMain.oIApplication, opens the
+' locator dialog for the table model and locator that the class's field names.
 Imports Galtarix.Locator
 
 Public Class ctlDocEditor
@@ -65,6 +67,8 @@ Public Class ctlDocEditor
         AddHandler m_oPageBox.Paint, AddressOf PageBox_Paint
         AddHandler m_oPagePanel.Resize, Sub() LayoutPage()
         AddHandler m_oFieldGrid.CellValueChanged, AddressOf FieldGrid_CellValueChanged
+        AddHandler m_oFieldGrid.CellDoubleClick, AddressOf FieldGrid_CellDoubleClick
+        AddHandler m_oFieldGrid.CellBeginEdit, Sub(s, e) e.Cancel = CType(m_oFieldGrid.Rows(e.RowIndex).Tag, CscXDocField).Table.Columns.Count > 0
     End Sub
 
     ''' <summary>
@@ -229,7 +233,8 @@ Public Class ctlDocEditor
         m_bFillingFields = True
         m_oFieldGrid.Rows.Clear()
         For Each oField As CscXDocField In If(oFields, New CscXDocFields)
-            m_oFieldGrid.Rows(m_oFieldGrid.Rows.Add(oField.Name, oField.Text)).Tag = oField
+            Dim sText As String = If(oField.Table.Columns.Count = 0, oField.Text, String.Format("[table: {0} rows x {1} columns]", oField.Table.Rows.Count, oField.Table.Columns.Count))
+            m_oFieldGrid.Rows(m_oFieldGrid.Rows.Add(oField.Name, sText)).Tag = oField
         Next
         m_bFillingFields = False
         m_oPageBox.Invalidate()
@@ -240,6 +245,15 @@ Public Class ctlDocEditor
         CType(m_oFieldGrid.Rows(e.RowIndex).Tag, CscXDocField).Text = CStr(m_oFieldGrid.Rows(e.RowIndex).Cells(1).Value & "")
         m_bXDocChanged = True
         m_oPageBox.Invalidate()
+    End Sub
+
+    Private Sub FieldGrid_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+        If e.RowIndex < 0 Then Return
+        Dim oField As CscXDocField = CType(m_oFieldGrid.Rows(e.RowIndex).Tag, CscXDocField)
+        Dim oTraining As ITrainingDialog = TryCast(modMain.oIApplication, ITrainingDialog)
+        If oField.Table.Columns.Count = 0 OrElse oTraining Is Nothing Then Return
+        Dim oFieldDef As CscFieldDef = If(m_oClass Is Nothing, Nothing, m_oClass.Fields.ItemByName(oField.Name))
+        oTraining.ShowLocatorDialog(If(oFieldDef Is Nothing, "", oFieldDef.TableModel), oField.Name, If(oFieldDef Is Nothing, "", oFieldDef.Locator))
     End Sub
 
     Private Sub PageBox_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)

@@ -71,21 +71,28 @@ Public Module Registry
 End Module
 
 ''' <summary>
-''' The user interface language: the culture named by the value "Language" under the given key.
+''' The user interface language, for texts and formats: the culture named by the value "Language"
+''' under the given key.
 ''' </summary>
 Public Module Culture
     Private m_oStartCulture As CultureInfo
+    Private m_oStartFormats As CultureInfo
 
     Public Sub InitializeCulture(ByVal sRegKey As String)
         m_oStartCulture = Thread.CurrentThread.CurrentUICulture
+        m_oStartFormats = Thread.CurrentThread.CurrentCulture
         Using oKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sRegKey)
             Dim sLanguage As String = If(oKey Is Nothing, "", CStr(oKey.GetValue("Language", "")))
-            If sLanguage <> "" Then Thread.CurrentThread.CurrentUICulture = New CultureInfo(sLanguage)
+            If sLanguage = "" Then Return
+            Thread.CurrentThread.CurrentUICulture = New CultureInfo(sLanguage)
+            Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(sLanguage)
         End Using
     End Sub
 
     Public Sub UninitializeCulture()
-        If m_oStartCulture IsNot Nothing Then Thread.CurrentThread.CurrentUICulture = m_oStartCulture
+        If m_oStartCulture Is Nothing Then Return
+        Thread.CurrentThread.CurrentUICulture = m_oStartCulture
+        Thread.CurrentThread.CurrentCulture = m_oStartFormats
     End Sub
 
     ''' <summary>
@@ -111,8 +118,41 @@ Public Class dlgErrorMessage
     End Function
 End Class
 
+''' <summary>
+''' The language dialog: English and the languages listed under the languages key (a value each,
+''' named by its culture, e.g. "de"), the current one chosen. The choice is kept as the value
+''' "Language" under the settings key, which Culture.InitializeCulture applies at the next start.
+''' The stand-in knows no further language packs, so it shows no link to them.
+''' </summary>
 Public Class dlgSelectLanguage
+    Inherits Form
+
     Public Sub DisplayLanguageDialog(ByVal oOwner As IWin32Window, ByVal sLanguagesKey As String, ByVal sRegKey As String, ByVal sTitle As String, ByVal sPrivateFolder As String, ByVal bShowLanguageLink As Boolean)
-        Throw New NotImplementedException()
+        Dim asNames As New List(Of String) From {"en"}
+        Dim sCurrent As String
+        Using oKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sLanguagesKey)
+            If oKey IsNot Nothing Then asNames.AddRange(oKey.GetValueNames().Except(asNames))
+        End Using
+        Using oKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sRegKey)
+            sCurrent = If(oKey Is Nothing, "", CStr(oKey.GetValue("Language", "")))
+        End Using
+        Dim oList As New ListBox With {.Dock = DockStyle.Fill, .DisplayMember = "NativeName", .DataSource = asNames.Select(Function(s) New CultureInfo(s)).ToList()}
+        Dim oButtons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .FlowDirection = FlowDirection.RightToLeft, .AutoSize = True}
+        Dim oCancel As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel}
+        Dim oOK As New Button With {.Text = "OK", .DialogResult = DialogResult.OK}
+        oButtons.Controls.AddRange({oCancel, oOK})
+        Controls.AddRange({oList, oButtons})
+        AcceptButton = oOK
+        CancelButton = oCancel
+        Text = sTitle
+        ClientSize = New Drawing.Size(280, 220)
+        StartPosition = FormStartPosition.CenterParent
+        ShowInTaskbar = False
+        AddHandler Shown, Sub() oList.SelectedIndex = Math.Max(asNames.IndexOf(sCurrent), 0)
+        If ShowDialog(oOwner) <> DialogResult.OK Then Return
+        Using oKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(sRegKey)
+            oKey.SetValue("Language", asNames(oList.SelectedIndex))
+        End Using
+        MessageBox.Show(oOwner, "The language is used from the next start of the program.", sTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 End Class
