@@ -49,11 +49,12 @@ Namespace Cascade.InvoiceLoc
         End Function
 
         ''' <summary>
-        ''' Reads a knowledge-base file; one that is not there yet starts empty, of the given type.
+        ''' Reads a knowledge-base file; one that is not there yet starts empty, of the given type and
+        ''' algorithm (General or Specific).
         ''' </summary>
-        Public Shared Function Open(ByVal sFilename As String, ByVal sType As String) As CscKnowledgeBase
+        Public Shared Function Open(ByVal sFilename As String, ByVal sType As String, Optional ByVal sAlgorithm As String = "General") As CscKnowledgeBase
             If Not File.Exists(sFilename) Then
-                Return New CscKnowledgeBase(sFilename, <KnowledgeBase Type=<%= sType %> Algorithm="General" Owner="" Description="" LicenseProtected="false"/>)
+                Return New CscKnowledgeBase(sFilename, <KnowledgeBase Type=<%= sType %> Algorithm=<%= sAlgorithm %> Owner="" Description="" LicenseProtected="false"/>)
             End If
             Dim oRoot As XElement = XDocument.Load(sFilename).Root
             If oRoot.Name <> "KnowledgeBase" Then Throw New InvalidDataException(Path.GetFileName(sFilename) & " is not a knowledge base.")

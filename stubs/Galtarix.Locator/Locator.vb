@@ -159,9 +159,19 @@ Public Module modOnlineTraining
     End Sub
 End Module
 
+''' <summary>
+''' A knowledge base's licence information: the stand-in holds no activation codes, so a protected
+''' one has none. Displaying it changes nothing.
+''' </summary>
 Public Class dlgKBLicenseInfo
+    Public Shared Function GetLicenseInfoString(ByVal oKBInfo As CscKnowledgeBaseInfo) As String
+        Return If(oKBInfo.IsLicenseProtected, "Protected, no activation code", "Not protected")
+    End Function
+
     Public Shared Function DisplayLicenseInfo(ByVal oMethod As ICscExtractionMethod, ByVal oKBInfo As CscKnowledgeBaseInfo, ByVal oOwner As IWin32Window) As Boolean
-        Throw New NotImplementedException()
+        MessageBox.Show(oOwner, "Knowledge base: " & Path.GetFileName(oKBInfo.FileName) & vbCrLf & "Extraction method: " & If(oMethod Is Nothing, "none", oMethod.Name) & vbCrLf &
+                        "Licence: " & GetLicenseInfoString(oKBInfo), Galtarix.Shared.modMain.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Return False
     End Function
 End Class
 
@@ -170,7 +180,7 @@ End Class
 ''' </summary>
 Public Class dlgInsertKBLicense
     Public Shared Function DisplayInsertLicDlg(ByVal oMethod As ICscExtractionMethod, ByVal oKBInfo As CscKnowledgeBaseInfo, ByVal oOwner As IWin32Window) As Boolean
-        MessageBox.Show(oOwner, "No activation code is accepted: this stand-in holds no licence data.", "", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        MessageBox.Show(oOwner, "No activation code is accepted: this stand-in holds no licence data.", Galtarix.Shared.modMain.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Return False
     End Function
 End Class
@@ -180,7 +190,7 @@ End Class
 ''' </summary>
 Public Class dlgCreateKBLicense
     Public Shared Sub DisplayLicenseDialog(ByVal oKBInfo As CscKnowledgeBaseInfo, ByVal oOwner As IWin32Window)
-        MessageBox.Show(oOwner, "No activation code is generated: this stand-in holds no licence data.", "", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        MessageBox.Show(oOwner, "No activation code is generated: this stand-in holds no licence data.", Galtarix.Shared.modMain.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
     End Sub
 End Class
 

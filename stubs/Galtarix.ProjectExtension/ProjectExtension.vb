@@ -159,26 +159,10 @@ Public Class ProjectExt
     End Function
 
     ''' <summary>
-    ''' The licence column of a knowledge base: the stand-in holds no activation codes.
+    ''' The licence column of a knowledge base: what its licence information says (Galtarix.Locator).
     ''' </summary>
     Public Shared Function GetKBLicenseInfoString(ByVal oKBInfo As CscKnowledgeBaseInfo, ByVal oAmountExtr As CscGerAmountExtraction, ByVal oDateExtr As CscGerDatesExtraction, ByVal oOrderExtr As CscGerOrderExtraction) As String
-        Return If(oKBInfo.IsLicenseProtected, "Protected, no activation code", "Not protected")
-    End Function
-End Class
-
-Public Class dlgCreateKnowledgeBase
-    Inherits Form
-
-    Public Sub DisplayCreateKBDialog(ByVal oProject As CscProject, ByVal oClass As CscClass, ByVal oOwner As IWin32Window)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-
-Public Class dlgOldImportKnowledgeBase
-    Inherits Form
-
-    Public Function ShowImportDialog(ByVal oProject As CscProject, ByVal oClass As CscClass, ByVal oOwner As IWin32Window) As Boolean
-        Throw New NotImplementedException()
+        Return Galtarix.Locator.dlgKBLicenseInfo.GetLicenseInfoString(oKBInfo)
     End Function
 End Class
 
