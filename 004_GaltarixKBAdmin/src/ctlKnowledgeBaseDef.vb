@@ -180,12 +180,12 @@ Public Class ctlKnowledgeBaseDef
         Return False
     End Function
     ''' <summary>
-    ''' The caller must ensure the selected row loaded. Error rows carry no KBInfo.
+    ''' False for an error row, which carries no KBInfo.
     ''' </summary>
     Public Function IsLicenseProtected() As Boolean
         If lviewKnowledgeBases.SelectedItems.Count = 1 Then
             Dim it As ListViewItemTag = CType(lviewKnowledgeBases.SelectedItems.Item(0).Tag, ListViewItemTag)
-            Return it.KBInfo.IsLicenseProtected
+            Return it.KBInfo IsNot Nothing AndAlso it.KBInfo.IsLicenseProtected
         End If
         Return False
     End Function
@@ -355,9 +355,8 @@ Public Class ctlKnowledgeBaseDef
         ' only put the filename into the extraction method, not the complete path
         Dim sFilename As String
         sFilename = oKBInfo.FileName
-        ' Keeps only the part after the last backslash, for example "C:\KB\amounts.kba" gives
-        ' "amounts.kba". With no backslash, LastIndexOf returns -1 and the whole string is kept.
-        sFilename = sFilename.Substring(sFilename.LastIndexOf("\") + 1)
+        ' Keeps only the file name, for example "C:\KB\amounts.kba" gives "amounts.kba".
+        sFilename = System.IO.Path.GetFileName(sFilename)
 
         Try
             If Not m_oAmountExtr Is Nothing Then
@@ -391,7 +390,7 @@ Public Class ctlKnowledgeBaseDef
         ' only put the filename into the extraction method, not the complete path
         Dim sFilename As String
         sFilename = oKBInfo.FileName
-        sFilename = sFilename.Substring(sFilename.LastIndexOf("\") + 1)
+        sFilename = System.IO.Path.GetFileName(sFilename)
 
         Try
             If Not m_oAmountExtr Is Nothing Then
@@ -582,6 +581,7 @@ Public Class ctlKnowledgeBaseDef
                         If (oLVI Is Nothing) Then
                             oLVI = New System.Windows.Forms.ListViewItem(fiKBFile.Name)
                             lviewKnowledgeBases.Items.Add(oLVI)
+                            oLVI.SubItems.Add("")
                             oLVI.SubItems.Add(fiKBFile.LastWriteTime.ToString("g"))
                             oLVI.SubItems.Add("?")
                             oLVI.SubItems.Add(ex.Message)
@@ -741,7 +741,7 @@ Public Class ctlKnowledgeBaseDef
                     End If
                     tState = CType(utmKnowledgeBase.Tools("Use Knowledge Base"), Infragistics.Win.UltraWinToolbars.StateButtonTool)
                     m_bSkipToolEvents = True
-                    tState.Checked = True
+                    tState.Checked = lviewKnowledgeBases.SelectedItems.Item(0).Checked
                     m_bSkipToolEvents = False
                 End If
         End Select
@@ -769,12 +769,13 @@ Public Class ctlKnowledgeBaseDef
                 If KBInfo Is Nothing Then
                     sCombString = String.Format(m_oResMgr.GetString(""), it.FileInfo.Name)
                     MsgBox(sCombString, MsgBoxStyle.Exclamation, m_IOEM.MsgBoxTitle)
+                    e.NewValue = e.CurrentValue
                     Exit Sub
                 Else
                     UseKnowledgeBase(KBInfo)
                     bInUse = True
                 End If
-            Else
+            ElseIf Not KBInfo Is Nothing Then
                 RemoveKnowledgeBase(KBInfo)
                 bInUse = False
             End If
