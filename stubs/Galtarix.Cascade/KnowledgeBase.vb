@@ -3,8 +3,8 @@
 ' Plain stand-in; not the maker's engine.
 '
 ' The knowledge-base file (.kba amounts, .kbi dates, .kbo orders; in the project's KnowledgeBases
-' folder) is the stand-in's own plain XML; CscKnowledgeBaseInfo.LoadInfo reads its head, training
-' writes its samples:
+' folder) is the stand-in's own plain XML; CscKnowledgeBaseInfo.LoadInfo reads its head, Create
+' (Galtarix.ProjectExtension.dlgCreateKnowledgeBase) writes it without samples, training writes them:
 '   <KnowledgeBase Type="GerAmounts" Algorithm="General" Owner="" Description="" LicenseProtected="false">
 '     <Sample Document="/kb/TrainingSets/Invoice/a.xdc" Class="Invoice">     one per trained document
 '       <Field Name="Total" Value="12.50" Page="0" Left="200" Top="400" Width="80" Height="20"
