@@ -3,8 +3,8 @@
 ' Plain stand-in; not the maker's engine.
 '
 ' The knowledge-base file (.kba amounts, .kbi dates, .kbo orders; in the project's KnowledgeBases
-' folder) is the stand-in's own plain XML; CscKnowledgeBaseInfo.LoadInfo reads its head, training
-' writes its samples:
+' folder) is the stand-in's own plain XML; CscKnowledgeBaseInfo.LoadInfo reads its head, Create
+' (Galtarix.ProjectExtension.dlgCreateKnowledgeBase) writes it without samples, training writes them:
 '   <KnowledgeBase Type="GerAmounts" Algorithm="General" Owner="" Description="" LicenseProtected="false">
 '     <Sample Document="/kb/TrainingSets/Invoice/a.xdc" Class="Invoice">     one per trained document
 '       <Field Name="Total" Value="12.50" Page="0" Left="200" Top="400" Width="80" Height="20"
@@ -49,11 +49,12 @@ Namespace Cascade.InvoiceLoc
         End Function
 
         ''' <summary>
-        ''' Reads a knowledge-base file; one that is not there yet starts empty, of the given type.
+        ''' Reads a knowledge-base file; one that is not there yet starts empty, of the given type and
+        ''' algorithm (General or Specific).
         ''' </summary>
-        Public Shared Function Open(ByVal sFilename As String, ByVal sType As String) As CscKnowledgeBase
+        Public Shared Function Open(ByVal sFilename As String, ByVal sType As String, Optional ByVal sAlgorithm As String = "General") As CscKnowledgeBase
             If Not File.Exists(sFilename) Then
-                Return New CscKnowledgeBase(sFilename, <KnowledgeBase Type=<%= sType %> Algorithm="General" Owner="" Description="" LicenseProtected="false"/>)
+                Return New CscKnowledgeBase(sFilename, <KnowledgeBase Type=<%= sType %> Algorithm=<%= sAlgorithm %> Owner="" Description="" LicenseProtected="false"/>)
             End If
             Dim oRoot As XElement = XDocument.Load(sFilename).Root
             If oRoot.Name <> "KnowledgeBase" Then Throw New InvalidDataException(Path.GetFileName(sFilename) & " is not a knowledge base.")
