@@ -277,7 +277,7 @@ Public Class ctlDocTrainingExBarCtrl
             Me.Cursor = Windows.Forms.Cursors.WaitCursor
             For Each oItem In lvwSelFolder.SelectedItems
                 Dim oTrainDC As Galtarix.Mailroom.NewSamples.TrainDoc = CType(oItem.Tag, Galtarix.Mailroom.NewSamples.TrainDoc)
-                Dim sXDCFilename As String = m_sNewSamplesDir & "\" & oItem.Text
+                Dim sXDCFilename As String = IO.Path.Combine(m_sNewSamplesDir, oItem.Text)
 
                 ' XDOC must exist!
                 Dim oXDC As New Galtarix.Cascade.XDoc.CscXDocument
@@ -339,7 +339,7 @@ Public Class ctlDocTrainingExBarCtrl
                     ' The XDoc is loaded before its file is deleted because the source file names
                     ' come from the XDoc itself. Deleting the XDC first would leave its source
                     ' files behind.
-                    Dim sXDCFilename As String = String.Concat(m_sNewSamplesDir, "\", oItem.Text)
+                    Dim sXDCFilename As String = IO.Path.Combine(m_sNewSamplesDir, oItem.Text)
 
                     Dim oXDoc As New Galtarix.Cascade.XDoc.CscXDocument
                     ' If the XDC cannot be loaded, the exception is not caught here and the loop
@@ -402,7 +402,7 @@ Public Class ctlDocTrainingExBarCtrl
         Dim sFilename As String = m_oCurXDoc.FileName
 
         ' Get TrainDoc-Object for current XDoc
-        sFilename = sFilename.Substring(sFilename.LastIndexOf("\") + 1)
+        sFilename = IO.Path.GetFileName(sFilename)
         oTrainTemp.GetByFilename(sFilename)
         oTrainTemp.UpdateCompleted(True)
 
@@ -414,6 +414,7 @@ Public Class ctlDocTrainingExBarCtrl
                 ' Sub-item 1 is the Trained column. Only the first matching file name is updated.
                 oSubItem = oItem.SubItems(1)
                 oSubItem.Text = m_oResMgr.GetString("yes")
+                oTrainListview.Completed = True
                 Exit For
             End If
         Next
@@ -423,7 +424,7 @@ Public Class ctlDocTrainingExBarCtrl
         ' Get TrainDoc-Object for current XDoc
         Dim oTrainTemp As New Galtarix.Mailroom.NewSamples.TrainDoc(m_oNewSamplesDB)
         Dim sFilename As String = m_oCurXDoc.FileName
-        sFilename = sFilename.Substring(sFilename.LastIndexOf("\") + 1)
+        sFilename = IO.Path.GetFileName(sFilename)
         oTrainTemp.GetByFilename(sFilename)
 
         ' Return with training state of current XDoc
@@ -475,7 +476,7 @@ Public Class ctlDocTrainingExBarCtrl
             SetTrainDocDetails(CType(oItem.Tag, Galtarix.Mailroom.NewSamples.TrainDoc))
 
             oItem.BackColor = Color.LightGray
-            sFilename = m_sNewSamplesDir & "\" & oItem.Text
+            sFilename = IO.Path.Combine(m_sNewSamplesDir, oItem.Text)
             Try
                 m_oCurXDoc = New Galtarix.Cascade.XDoc.CscXDocument
                 ' On a load failure m_oCurXDoc is Nothing, and OnDisplayDocument is still raised
@@ -563,7 +564,7 @@ Public Class ctlDocTrainingExBarCtrl
 
         If (lvwSelFolder.SelectedItems.Count > 0) Then
             oItem = lvwSelFolder.SelectedItems.Item(0)
-            sFilename = m_sNewSamplesDir & "\" & oItem.Text
+            sFilename = IO.Path.Combine(m_sNewSamplesDir, oItem.Text)
         End If
 
         Return sFilename
