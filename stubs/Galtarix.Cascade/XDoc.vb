@@ -4,7 +4,7 @@
 ' The document file (.xdc) is the stand-in's own plain XML; CscXDocument.Load reads it, Save writes it:
 '   <XDocument>
 '     <SourceFile Name="scan.tif" Format="TIFF"/>     an image; a file beside the .xdc by name only
-'     <Page Source="0" Frame="1"/>                    a page: its source file (index) and frame
+'     <Page Source="0" Frame="0"/>                    a page: its source file and frame (0-based)
 '     <Representation>                                the words read, each with its page (0-based)
 '       <Word Text="Total" Page="0" Left="40" Top="400" Width="90" Height="20"/>   and box in pixels
 '     </Representation>
