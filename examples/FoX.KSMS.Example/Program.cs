@@ -90,10 +90,11 @@ namespace FoX.KSMS.Example
                 Console.WriteLine( "CanTry(KC) = " + cHosts.CanTry( eDBExecutionMode.eExecMode_KC ) + ": " +
                                    cError.Message + " [" + cError.Data[ "KSMS_eExceptionType" ] + "]" );
 
+                // TryFailed above may have demoted the only KP host: revive all hosts first.
+                cHosts.ResetAll();
                 string sContext = cHosts.GetHost( eDBExecutionMode.eExecMode_KP ).GetContext( "Invoices" );
                 Console.WriteLine( "GetContext(\"Invoices\") on the KP host = " + sContext +
                                    ", database " + Host.GetDatabasenameFromContext( sContext ) );
-                cHosts.ResetAll();
                 return 0;
             }
             finally
