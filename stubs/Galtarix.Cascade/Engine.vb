@@ -1,6 +1,13 @@
 ' Stand-in for the document engine (Galtarix.Cascade.* and Galtarix.Memphis.*), a plain stand-in
 ' with the members part 004 calls. Every component licence activation is refused. Not the maker's
 ' engine.
+'
+' Reading (MpsPageRecognizing.Recognize) takes a page's words from the plain text file beside its
+' image: the image's name with the extension .txt (for an image of several pages, their texts one
+' after another, each ended by a form feed). The text stands as laid out on the page in cells of
+' 12 x 24 pixels: a word, a run of characters without blanks, at column c of line l (both from 0)
+' gets the box Left 12c, Top 24l, Width 12 per character, Height 24. A page without such a file has
+' no words.
 Namespace Cascade
 
     ''' <summary>
@@ -173,8 +180,33 @@ Namespace Memphis.Forms
             Cascade.Refuse("Galtarix Memphis page recognition")
         End Sub
 
+        Public Const CELL_WIDTH As Integer = 12
+        Public Const CELL_HEIGHT As Integer = 24
+
+        ''' <summary>
+        ''' Reads the page lPageIndex, or with -1 every page marked ExecuteOCR, into the document's
+        ''' first representation (see the top of this file), in place of the words it had there.
+        ''' </summary>
         Public Sub Recognize(ByVal XDoc As Cascade.XDoc.CscXDocument, ByVal oProfile As IMpsPageRecogProfile, ByVal lPageIndex As Integer)
-            Throw New NotImplementedException()
+            If XDoc.Representations.Count = 0 Then XDoc.Representations.Add(New Cascade.XDoc.CscXDocRepresentation)
+            Dim oWords As Cascade.CscList(Of Cascade.XDoc.CscXDocWord) = XDoc.Representations(0).Words
+            For lPage As Integer = 0 To XDoc.CDoc.Pages.Count - 1
+                Dim oPage As Cascade.XDoc.CscCDocPage = XDoc.CDoc.Pages(lPage)
+                If If(lPageIndex < 0, Not oPage.ExecuteOCR, lPage <> lPageIndex) Then Continue For
+                For i As Integer = oWords.Count - 1 To 0 Step -1
+                    If oWords(i).PageIndex = lPage Then oWords.RemoveAt(i)
+                Next
+                Dim sTextFile As String = IO.Path.ChangeExtension(oPage.SourceFile.FileName, ".txt")
+                Dim asPages As String() = If(IO.File.Exists(sTextFile), IO.File.ReadAllText(sTextFile).Split(ChrW(12)), New String() {})
+                Dim asLines As String() = If(oPage.FrameIndex < asPages.Length, asPages(oPage.FrameIndex).Replace(vbCr, "").Split(ChrW(10)), New String() {})
+                For lLine As Integer = 0 To asLines.Length - 1
+                    For Each oMatch As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(asLines(lLine), "\S+")
+                        oWords.Add(New Cascade.XDoc.CscXDocWord With {.Text = oMatch.Value, .PageIndex = lPage, .Left = CELL_WIDTH * oMatch.Index,
+                                                                      .Top = CELL_HEIGHT * lLine, .Width = CELL_WIDTH * oMatch.Length, .Height = CELL_HEIGHT})
+                    Next
+                Next
+                oPage.ExecuteOCR = False
+            Next
         End Sub
     End Class
 

@@ -18,6 +18,13 @@
 ' nearest word over it. A value without a place of its own is looked for among the document's
 ' words. Training a document again replaces its sample; batch training of a class replaces all
 ' the samples of the class.
+'
+' Extraction (CscClass.Extract) fills each field of the class but its tables from the document's
+' words by the samples of that field in the knowledge bases the class uses: a run of words on one
+' line, as many as in the sample's value, scores a point for each of the sample's Before and Above
+' words that the run has beside it in the same way (letter case aside). The run of most points
+' wins, the first sample's and the first in the words' order among equals; with no point anywhere
+' the field stays empty. The field takes the run's words, one blank between each, and its place.
 Imports System.IO
 Imports System.Xml.Linq
 
@@ -75,17 +82,64 @@ Namespace Cascade.InvoiceLoc
                 Dim oElement = <Field Name=<%= oField.Name %> Value=<%= oField.Text %>/>
                 Dim oPlace As XDoc.CscXDocArea = PlaceOf(oXDoc, oField)
                 If oPlace IsNot Nothing Then
-                    Dim oPageWords = oXDoc.Words.Where(Function(w) w.PageIndex = oPlace.PageIndex)
-                    Dim oBefore = oPageWords.Where(Function(w) OnLine(w, oPlace) AndAlso w.Left + w.Width <= oPlace.Left).OrderByDescending(Function(w) w.Left + w.Width).FirstOrDefault()
-                    Dim oAbove = oPageWords.Where(Function(w) w.Top + w.Height <= oPlace.Top AndAlso w.Left < oPlace.Left + oPlace.Width AndAlso w.Left + w.Width > oPlace.Left).OrderByDescending(Function(w) w.Top + w.Height).FirstOrDefault()
+                    Dim asBeside As String() = Beside(oXDoc, oPlace)
                     oElement.Add(New XAttribute("Page", oPlace.PageIndex), New XAttribute("Left", oPlace.Left), New XAttribute("Top", oPlace.Top),
                                  New XAttribute("Width", oPlace.Width), New XAttribute("Height", oPlace.Height),
-                                 New XAttribute("Before", If(oBefore Is Nothing, "", oBefore.Text)), New XAttribute("Above", If(oAbove Is Nothing, "", oAbove.Text)))
+                                 New XAttribute("Before", asBeside(0)), New XAttribute("Above", asBeside(1)))
                 End If
                 oSample.Add(oElement)
             Next
             m_oRoot.Add(oSample)
         End Sub
+
+        ''' <summary>
+        ''' The words beside a place on its page ("" for none): Before, the nearest word left of it
+        ''' on its line, and Above, the nearest word over it.
+        ''' </summary>
+        Private Shared Function Beside(ByVal oXDoc As Project.CscXDocument, ByVal oPlace As XDoc.CscXDocArea) As String()
+            Dim oPageWords = oXDoc.Words.Where(Function(w) w.PageIndex = oPlace.PageIndex)
+            Dim oBefore = oPageWords.Where(Function(w) OnLine(w, oPlace) AndAlso w.Left + w.Width <= oPlace.Left).OrderByDescending(Function(w) w.Left + w.Width).FirstOrDefault()
+            Dim oAbove = oPageWords.Where(Function(w) w.Top + w.Height <= oPlace.Top AndAlso w.Left < oPlace.Left + oPlace.Width AndAlso w.Left + w.Width > oPlace.Left).OrderByDescending(Function(w) w.Top + w.Height).FirstOrDefault()
+            Return {If(oBefore Is Nothing, "", oBefore.Text), If(oAbove Is Nothing, "", oAbove.Text)}
+        End Function
+
+        ''' <summary>
+        ''' Fills the class's fields from the document's words by the samples of the knowledge bases
+        ''' (rule at the top of this file); a field the document lacks is added.
+        ''' </summary>
+        Public Shared Sub Extract(ByVal oXDoc As Project.CscXDocument, ByVal oClass As Project.CscClass, ByVal oKnowledgeBases As List(Of CscKnowledgeBase))
+            Dim oWords As CscList(Of XDoc.CscXDocWord) = oXDoc.Words
+            For Each oFieldDef As Project.CscFieldDef In oClass.Fields.Where(Function(f) f.TableModel = "")
+                Dim oField As XDoc.CscXDocField = If(oXDoc.Fields.ItemByName(oFieldDef.Name), oXDoc.Fields.Create(oFieldDef.Name))
+                Dim oBest As XDoc.CscXDocWord = Nothing
+                Dim lBest As Integer = 0
+                For Each oSample As XElement In oKnowledgeBases.SelectMany(Function(k) k.m_oRoot.<Sample>.<Field>).Where(Function(f) f.@Name = oFieldDef.Name)
+                    Dim lLength As Integer = oSample.@Value.Split(CType(Nothing, Char()), StringSplitOptions.RemoveEmptyEntries).Length
+                    For i As Integer = 0 To oWords.Count - lLength
+                        Dim oFirst As XDoc.CscXDocWord = oWords(i)
+                        Dim oRun = oWords.Skip(i).Take(lLength).ToList()
+                        If lLength = 0 OrElse oFirst.PageIndex < 0 OrElse oRun.Any(Function(w) w.PageIndex <> oFirst.PageIndex OrElse Not OnLine(w, oFirst)) Then Continue For
+                        Dim lTop As Integer = oRun.Min(Function(w) w.Top)
+                        Dim oPlace As New XDoc.CscXDocWord With {.Text = String.Join(" ", oRun.Select(Function(w) w.Text)), .PageIndex = oFirst.PageIndex, .Left = oFirst.Left, .Top = lTop,
+                                                                 .Width = oRun.Max(Function(w) w.Left + w.Width) - oFirst.Left, .Height = oRun.Max(Function(w) w.Top + w.Height) - lTop}
+                        Dim asBeside As String() = Beside(oXDoc, oPlace)
+                        Dim lPoints As Integer = If(Matches(oSample.@Before, asBeside(0)), 1, 0) + If(Matches(oSample.@Above, asBeside(1)), 1, 0)
+                        If lPoints > lBest Then oBest = oPlace : lBest = lPoints
+                    Next
+                Next
+                oField.Text = If(oBest Is Nothing, "", oBest.Text)
+                oField.PageIndex = If(oBest Is Nothing, -1, oBest.PageIndex)
+                If oBest Is Nothing Then Continue For
+                oField.Left = oBest.Left
+                oField.Top = oBest.Top
+                oField.Width = oBest.Width
+                oField.Height = oBest.Height
+            Next
+        End Sub
+
+        Private Shared Function Matches(ByVal sLearned As String, ByVal sWord As String) As Boolean
+            Return sLearned <> "" AndAlso String.Equals(sLearned, sWord, StringComparison.OrdinalIgnoreCase)
+        End Function
 
         ''' <summary>
         ''' Drops what the documents of the class taught.

@@ -19,6 +19,11 @@
 ' as they are typed; with CheckPassword set, Load asks for them through AskForReadPassword and
 ' AskForWritePassword. Beside the file lie TrainingSets/<class>/ and KnowledgeBases/
 ' (Galtarix.Locator.modExtrTrainSet); CscKnowledgeBaseInfo.LoadInfo tells the knowledge-base file.
+'
+' Classification (CscProject.ClassifyXDoc) chooses the first class, in the file's order, whose name
+' is one of the document's words (letter case aside); else the default class, when there is one.
+' Extraction (CscClass.Extract) fills the class's fields from the document's words by what its
+' knowledge bases learned in training (rule at the top of KnowledgeBase.vb).
 Imports System.IO
 Imports System.Xml.Linq
 
@@ -210,8 +215,15 @@ Namespace Cascade.Project
             Return String.Equals(sValue, "true", StringComparison.OrdinalIgnoreCase)
         End Function
 
+        ''' <summary>
+        ''' Gives the document the class chosen by the rule at the top of this file as its
+        ''' classification result; one without a class chosen has no final class.
+        ''' </summary>
         Public Sub ClassifyXDoc(ByVal XDoc As CscXDocument)
-            Throw New NotImplementedException()
+            Dim oClass As CscClass = m_Classes.FirstOrDefault(Function(c) XDoc.Words.Any(Function(w) String.Equals(w.Text, c.Name, StringComparison.OrdinalIgnoreCase)))
+            If oClass Is Nothing Then oClass = ClassByID(DefaultClassId)
+            XDoc.ClassificationResult = New CscResult
+            If oClass IsNot Nothing Then XDoc.ClassificationResult.FinalClassIds.Add(oClass.ID)
         End Sub
 
         ''' <summary>
@@ -252,8 +264,13 @@ Namespace Cascade.Project
         Public ReadOnly Property Fields() As New CscFieldDefs
         Public ReadOnly Property Locators() As New CscList(Of CscLocatorDef)
 
+        ''' <summary>
+        ''' Fills the class's fields by the knowledge bases its extraction methods use, those in the
+        ''' KnowledgeBases folder beside the project file (rule at the top of KnowledgeBase.vb).
+        ''' </summary>
         Public Sub Extract(ByVal XDoc As CscXDocument)
-            Throw New NotImplementedException()
+            Dim sFolder As String = Path.Combine(Path.GetDirectoryName(Path.GetFullPath(Project.FileName)), "KnowledgeBases")
+            InvoiceLoc.CscKnowledgeBase.Extract(XDoc, Me, InvoiceLoc.CscKnowledgeBase.OfClass(Me, sFolder))
         End Sub
     End Class
 
