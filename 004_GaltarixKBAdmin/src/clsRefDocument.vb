@@ -129,6 +129,7 @@ Public Class clsRefDocument
 
     Public Sub ReloadXDoc()
         m_oXDoc = Nothing
+        m_Fields.Clear()
         LoadXDoc()
     End Sub
 

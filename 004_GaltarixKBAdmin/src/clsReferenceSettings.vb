@@ -116,17 +116,19 @@ Public Class clsReferenceSettings
     End Property
 
     ''' <summary>
-    ''' Replaces every field item, so all fields of the class start out excluded from the
-    ''' comparison.
+    ''' Replaces every field item by one for each field of the class, which keeps the choice an
+    ''' item of its name had (those read from the settings file among them); other fields start out
+    ''' excluded from the comparison.
     ''' </summary>
     Public Sub SetupFieldItems(ByVal oTrainClass As CscClass)
+        Dim oPrevious As New List(Of clsRefFieldItem)(m_FieldItems)
 
         m_sTrainClassName = oTrainClass.Name
         m_FieldItems.Clear()
         For index As Integer = 0 To oTrainClass.Fields.Count - 1 Step 1
             Dim item As New clsRefFieldItem
             item.Name = oTrainClass.Fields(CObj(index)).Name
-            item.UseForCompare = False
+            item.UseForCompare = oPrevious.Exists(Function(o) o.Name = item.Name AndAlso o.UseForCompare)
             m_FieldItems.Add(item)
         Next
         m_bIsInitialized = True

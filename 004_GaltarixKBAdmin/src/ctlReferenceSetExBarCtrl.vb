@@ -184,6 +184,8 @@ Public Class ctlReferenceSetExBarCtrl
         Dim oDirInfo As New DirectoryInfo(Path)
 
         Me.lvwSelFolder.Items.Clear()
+        m_oCurrentRefDoc = Nothing
+        RaiseEvent OnDisplayDocument(m_oCurrentRefDoc)
         m_DocCount = 0
         m_DocIndex = 0
 

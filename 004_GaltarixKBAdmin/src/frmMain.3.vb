@@ -805,6 +805,7 @@ Partial Public Class frmMain
         CreateKnowledgeBaseButtonTool1.InstanceProps.IsFirstInGroup = True
         SelectClassForExtractionTrainingButtonTool1.InstanceProps.IsFirstInGroup = True
         ProjectPopupMenuTool.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {TrainProjectButtonTool2, CreateKnowledgeBaseButtonTool1, ImportKnowledgeBaseButtonTool1, DeleteKnowledgeBaseButtonTool1, ActivationCodePopupMenuTool1, SelectClassForExtractionTrainingButtonTool1})
+        ProjectPopupMenuTool.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("Test Settings"))
         '
         'ExtractFolderButtonTool
         '

@@ -340,9 +340,7 @@ Partial Public Class frmMain
 
                 XDoc = Me.CtlReferenceSet1.XDocument
                 sFile = XDoc.FileName
-                ' LastIndexOf returns -1 when there is no backslash, so the whole name is kept.
-                ' "C:\ref\a.xml" becomes "a.xml".
-                sFile = sFile.Substring(sFile.LastIndexOf("\") + 1)
+                sFile = Path.GetFileName(sFile)
 
                 ' Read the representations
 
@@ -466,7 +464,7 @@ Partial Public Class frmMain
 
         Dim sFile As String
         sFile = oXDoc.FileName
-        sFile = sFile.Substring(sFile.LastIndexOf("\") + 1)
+        sFile = Path.GetFileName(sFile)
 
         ' Read the representations
         If oXDoc.Representations.Count = 0 _
