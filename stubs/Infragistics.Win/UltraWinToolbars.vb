@@ -408,13 +408,6 @@ Namespace UltraWinToolbars
             control.ContextMenuStrip = NewContextMenu(popupKey)
         End Sub
 
-        ''' <summary>Shows the popup menu tool of this key as a context menu at the mouse position.</summary>
-        Public Sub ShowPopup(ByVal popupKey As String)
-            Dim menu As ContextMenuStrip = NewContextMenu(popupKey)
-            AddHandler menu.Closed, Sub(s, e) m_Strips.Remove(menu)
-            menu.Show(Cursor.Position)
-        End Sub
-
         Private Function NewContextMenu(ByVal popupKey As String) As ContextMenuStrip
             Dim menu As New ContextMenuStrip
             m_Strips.Add(menu)
