@@ -377,6 +377,7 @@ Public Class Licensing
             m_Kadmos = LD.Kadmos
             m_ArabicOCR = LD.ArabicOCR
             m_DocumentSeparation = LD.DocumentSeparation
+            m_ProjectPlanner = LD.ProjectPlanner
             m_LocTable = LD.Loc_Table
             m_LocA2iAField = LD.Loc_A2iA_Field
             m_LocA2iACheck = LD.Loc_A2iA_Check

@@ -40,9 +40,11 @@ Public Class OEMTests
         Dim oData As New clsLicenceData50()
         oData.LicType = clsLicenceData50.eLicType.Eval
         oData.Expires = Now.AddDays(-2).ToString("yyyy-M-d")
+        oData.ProjectPlanner = True
         oLic.SetLicense(oData)
         Assert.True(oLic.IsExpired(True))
         Assert.Equal("Demo", oLic.LicenseType)
+        Assert.True(oLic.ProjectPlanner)
 
         oData.Expires = Now.ToString("yyyy-M-d")   ' valid through the whole expiry day
         oLic.SetLicense(oData)
