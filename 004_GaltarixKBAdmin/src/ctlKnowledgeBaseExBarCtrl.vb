@@ -431,7 +431,7 @@ Public Class ctlKnowledgeBaseExBarCtrl
           oDetailsGroup.Items("Type").Visible = False
           oDetailsGroup.Items("State").Visible = False
           oDetailsGroup.Items("Filename").Visible = False
-          If m_nInvalidDocCount > 0 Then
+          If m_nInvalidDocCount = 0 Then
             oDetailsGroup.Items("Invalid").Visible = False
             oDetailsGroup.Items("Valid").Visible = True
           Else

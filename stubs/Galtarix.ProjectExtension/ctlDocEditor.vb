@@ -2,7 +2,7 @@
 ' viewer of a document's pages and fields. Not the maker's library.
 '
 ' The fields are listed by name and text beside the current page's image, which is shown to fit
-' until zoomed. The display mode marks the listed fields that have a place on the page: TRAINING
+' until zoomed; the words read on the page are outlined in grey. The display mode marks the listed fields that have a place on the page: TRAINING
 ' outlines them, UnderLine underlines them, BackColor shades them, NONE marks nothing. With field
 ' editing allowed the texts can be changed; a changed document raises XDocChanged before the editor
 ' lets it go, and is saved when the handler asks for it. A table field lists its size; a double click
@@ -257,6 +257,11 @@ Public Class ctlDocEditor
     End Sub
 
     Private Sub PageBox_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+        If XDocument IsNot Nothing Then
+            For Each oWord As CscXDocWord In XDocument.Words.Where(Function(w) w.PageIndex = m_lCurrentPage)
+                e.Graphics.DrawRectangle(Pens.Gray, CInt(oWord.Left * m_dZoom), CInt(oWord.Top * m_dZoom), CInt(oWord.Width * m_dZoom), CInt(oWord.Height * m_dZoom))
+            Next
+        End If
         If m_oShownFields Is Nothing OrElse m_eDisplayMode = eDisplayMode.NONE Then Return
         Using oPen As New Pen(Color.Red, 2), oBrush As New SolidBrush(Color.FromArgb(80, Color.Yellow))
             For Each oField As CscXDocField In m_oShownFields

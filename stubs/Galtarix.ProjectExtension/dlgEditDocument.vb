@@ -81,8 +81,15 @@ Public Class dlgEditDocument
         Return m_eResult
     End Function
 
+    ''' <summary>
+    ''' A document not read yet is first read by the program, which owns the recognition profile.
+    ''' </summary>
     Private Sub ShowDocument(ByVal oXDoc As CscXDocument, ByVal bAllowPrevious As Boolean, ByVal bAllowNext As Boolean)
         m_oXDoc = oXDoc
+        If oXDoc.Words.Count = 0 Then
+            Dim bDocChanged As Boolean
+            RaiseEvent OnReadingDocument(oXDoc, False, False, bDocChanged)
+        End If
         For Each oFieldDef As CscFieldDef In If(m_oClass Is Nothing, New CscFieldDefs, m_oClass.Fields)
             If Not oXDoc.Fields.Exists(oFieldDef.Name) Then oXDoc.Fields.Create(oFieldDef.Name)
         Next

@@ -145,6 +145,33 @@ Partial Public Class KBAdminProjectTests
     End Sub
 
     <Fact>
+    Public Sub EditDialogHasTheProgramReadADocumentWithoutWordsSoItsTypedReferenceValueOutlivesExtraction()
+        WriteKnowledgeBase()
+        Dim sFolder As String = Path.Combine(m_sDir, "Reference")
+        WriteScan(sFolder, "a", "Invoice   Amount" & vbLf & "Total:    12.50")
+        Dim frm As frmMain = OpenWindow(WriteProject("Ref", {"Total", "Date"}))
+        Run(frm, "SwitchToGroup", 1)
+        RefSetPanel(frm).DisplayReferenceFolder(sFolder, False)
+        Using oBoxes As New ModalBoxes(
+            Function(f)
+                Dim oGrid As DataGridView = Descendants(f).OfType(Of DataGridView)().First()
+                oGrid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = "Date").Cells(1).Value = "2024-01-05"
+                Descendants(f).OfType(Of Button)().First(Function(b) b.Text = "&Save").PerformClick()
+                Return DialogResult.OK
+            End Function)
+            CType(frm.Controls.Find("CtlReferenceSet1", True)(0), ctlReferenceSet).EditDocument(Galtarix.ProjectExtension.dlgEditDocument.eEditMode.Reference)
+        End Using
+        Dim oXDoc As New CscXDocumentClass
+        oXDoc.Load(Path.Combine(sFolder, "a.xdc"))
+        Assert.Equal({"Invoice", "Amount", "Total:", "12.50"}, oXDoc.Words.Select(Function(w) w.Text))
+
+        Run(frm, "ExtractCurrentDocument")
+        oXDoc.Load(Path.Combine(sFolder, "a.xdc"))
+        Assert.Equal("2024-01-05", oXDoc.Fields.ItemByName("Date").Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ReferenceSettingsKeepTheComparedFieldsAndTheTenLastFoldersOverAProjectLoad()
         Dim sFile As String = WriteProject("Ref", {"Total", "Date"})
         Dim asFolders As String() = Enumerable.Range(0, 11).Select(Function(i) Path.Combine(m_sDir, "Set" & i)).ToArray()
