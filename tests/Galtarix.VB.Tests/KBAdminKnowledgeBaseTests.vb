@@ -112,6 +112,26 @@ Partial Public Class KBAdminProjectTests
     End Sub
 
     <Fact>
+    Public Sub ActivationCodesOfAUsedProtectedKnowledgeBaseAreRefusedAndChangeNothing()
+        WriteKnowledgeBase("amounts.kba", "GerAmounts", "General", True, 2)
+        Dim sKB As String = Path.Combine(m_sDir, "KnowledgeBases", "amounts.kba")
+        Dim abKB As Byte() = File.ReadAllBytes(sKB)
+        Dim frm As frmMain = OpenWindow(WriteKnowledgeBaseProject())
+        Assert.True(Row(frm, "amounts.kba").Checked)
+        Row(frm, "amounts.kba").Selected = True
+
+        Using oBoxes As New ModalBoxes(Function(f) DialogResult.OK)
+            frm.OnInsertLicense()
+            frm.OnGenerateLicense()
+            Assert.Equal({"No activation code is accepted: this stand-in holds no licence data.",
+                          "No activation code is generated: this stand-in holds no licence data."}, oBoxes.Seen)
+        End Using
+        Assert.Equal(abKB, File.ReadAllBytes(sKB))
+        Assert.False(frm.Text.EndsWith("*"))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub CreatedKnowledgeBaseIsListedAndADeletedOneLeavesFolderAndMethod()
         WriteKnowledgeBases()
         Dim frm As frmMain = OpenWindow(WriteKnowledgeBaseProject())

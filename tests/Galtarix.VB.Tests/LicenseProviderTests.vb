@@ -1,3 +1,8 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
 Imports Galtarix.Licensing
 Imports Galtarix.OEM
 Imports Xunit
@@ -80,6 +85,44 @@ Public Class LicenseProviderTests
         Dim oProvider As New clsLicenseProvider()
         Assert.False(oProvider.IsLicenseIDAvailableSAL(209, False))
         Assert.False(oProvider.IsLicenseIDAvailableAC(209, False))
+    End Sub
+
+    <Fact>
+    Public Sub StationLicenceIsRefusedWithItsMessageAndReleasedAfterwards()
+        Dim oProvider As New clsLicenseProvider()
+        Using oBoxes As New ModalBoxes(Function(f) DialogResult.OK)
+            Assert.False(oProvider.RequestStationLicenseKC(525, False, "Licence test"))
+            Assert.Equal({"Licence 525 refused: no licence server is available."}, oBoxes.Seen)
+        End Using
+        oProvider.ReleaseStationLicenseKC(525, False)
+    End Sub
+
+    ''' <summary>
+    ''' The help file of an assembly: in the folder of the culture's short name beside it while it is
+    ''' there, else beside the assembly. No help viewer is here, so the question names the file taken.
+    ''' </summary>
+    <Fact>
+    Public Sub HelpFileIsTakenFromTheCultureFolderElseBesideTheAssembly()
+        Dim oAssembly As Assembly = GetType(clsLicenseProvider).Assembly
+        Dim sDir As String = Path.GetDirectoryName(oAssembly.Location)
+        Dim sCultureFolder As String = Path.Combine(sDir, "sr-Latn")
+        Dim oCulture As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Directory.CreateDirectory(sCultureFolder)
+        File.WriteAllText(Path.Combine(sCultureFolder, "Galtarix.Licensing.chm"), "")
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("sr-Latn-RS")
+        Try
+            modHelp.HelpFileName("") = Nothing
+            Using oBoxes As New ModalBoxes(Function(f) DialogResult.No)
+                modHelp.ShowHelp(0, 0, oAssembly, "Help test", "Private")
+                File.Delete(Path.Combine(sCultureFolder, "Galtarix.Licensing.chm"))
+                modHelp.ShowHelp(0, 0, oAssembly, "Help test", "Private")
+                Assert.Equal({sDir & "\sr-Latn\Galtarix.Licensing.chm", sDir & "\Galtarix.Licensing.chm"}.Select(
+                             Function(s) "Cannot find the help file " & s & ". Do you want to look for it yourself?"), oBoxes.Seen)
+            End Using
+        Finally
+            Thread.CurrentThread.CurrentCulture = oCulture
+            Directory.Delete(sCultureFolder, True)
+        End Try
     End Sub
 
     <Theory>
