@@ -9,8 +9,10 @@ Imports Xunit
 
 ''' <summary>
 ''' One class, so the tests that set the shared test client never run beside those that use the
-''' licence-client stand-ins.
+''' licence-client stand-ins; in the KBAdmin collection, so its message boxes never come up beside
+''' the main window's forms on another thread.
 ''' </summary>
+<Collection("KBAdmin")>
 Public Class LicenseProviderTests
 
     ''' <summary>
