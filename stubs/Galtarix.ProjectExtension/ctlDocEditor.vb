@@ -2,12 +2,13 @@
 ' viewer of a document's pages and fields. Not the maker's library.
 '
 ' The fields are listed by name and text beside the current page's image, which is shown to fit
-' until zoomed; the words read on the page are outlined in grey. The display mode marks the listed fields that have a place on the page: TRAINING
-' outlines them, UnderLine underlines them, BackColor shades them, NONE marks nothing. With field
-' editing allowed the texts can be changed; a changed document raises XDocChanged before the editor
-' lets it go, and is saved when the handler asks for it. A table field lists its size; a double click
-' on it trains its table locator: the program, handed over as modMain.oIApplication, opens the
-' locator dialog for the table model and locator that the class's field names.
+' until zoomed; the words read on the page are outlined in grey. The display mode marks the listed
+' fields that have a place on the page: TRAINING outlines them, UnderLine underlines them, BackColor
+' shades them, NONE marks nothing. With field editing allowed the texts can be changed; a changed
+' document raises XDocChanged before the editor lets it go, and is saved when the handler asks for
+' it. A table field lists its size; a double click on it trains its table locator: the program,
+' handed over as modMain.oIApplication, opens the locator dialog for the table model and locator
+' that the class's field names.
 Imports Galtarix.Locator
 
 Public Class ctlDocEditor
