@@ -315,9 +315,8 @@ Partial Public Class frmMain
         CtlDocEditor1.DisplayDocument(XDoc)
         'to avoid indicator boxes Locator
         CtlDocEditor1.SetViewerObserver(Nothing, False)
-        ' Field results are shown only when the document has more than one field. A document with
-        ' exactly one field shows none.
-        If XDoc IsNot Nothing AndAlso XDoc.Fields.Count > 1 Then
+        ' Field results are shown only when the document has fields.
+        If XDoc IsNot Nothing AndAlso XDoc.Fields.Count > 0 Then
             Dim oXDocFields As New XDocFields(XDoc.Fields, eFieldSource.FieldSourceXDoc)
             CtlDocEditor1.DisplayXDocFieldResults(oXDocFields)
         End If

@@ -273,7 +273,7 @@ Partial Class ctlDocTrainingExBarCtrl
         UltraExplorerBarGroup1.Items.AddRange(New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem() {UltraExplorerBarItem1, UltraExplorerBarItem2, UltraExplorerBarItem3, UltraExplorerBarItem4, UltraExplorerBarItem5, UltraExplorerBarItem6, UltraExplorerBarItem7, UltraExplorerBarItem8, UltraExplorerBarItem9})
         UltraExplorerBarGroup1.ItemSettings.ReserveImageSpace = Infragistics.Win.DefaultableBoolean.[True]
         UltraExplorerBarGroup1.Key = "Tasks"
-        UltraExplorerBarGroup1.Settings.ItemSort = Infragistics.Win.UltraWinExplorerBar.ItemSortType.Descending
+        UltraExplorerBarGroup1.Settings.ItemSort = Infragistics.Win.UltraWinExplorerBar.ItemSortType.None
         UltraExplorerBarGroup1.Text = "Tasks"
         UltraExplorerBarGroup2.Expanded = False
         UltraExplorerBarItem10.Key = "InsertDate"

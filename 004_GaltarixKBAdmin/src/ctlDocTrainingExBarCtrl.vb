@@ -329,6 +329,7 @@ Public Class ctlDocTrainingExBarCtrl
             End If
             For Each oItem In lvwSelFolder.SelectedItems
                 oTrain = CType(oItem.Tag, Galtarix.Mailroom.NewSamples.TrainDoc)
+                bError = False
                 Try
                     oTrain.Delete()
                 Catch ex As Exception

@@ -585,6 +585,9 @@ Public Class ctlKnowledgeBaseDef
                             oLVI.SubItems.Add(fiKBFile.LastWriteTime.ToString("g"))
                             oLVI.SubItems.Add("?")
                             oLVI.SubItems.Add(ex.Message)
+                            ' Empty algorithm and owner, so the row sorts by every column.
+                            oLVI.SubItems.Add("")
+                            oLVI.SubItems.Add("")
                             it = New ListViewItemTag(fiKBFile, ex.Message)
                             ' set the item object as tag
                             oLVI.Tag = it
@@ -767,7 +770,7 @@ Public Class ctlKnowledgeBaseDef
             ' take, not the current Checked value.
             If e.NewValue = CheckState.Checked Then
                 If KBInfo Is Nothing Then
-                    sCombString = String.Format(m_oResMgr.GetString(""), it.FileInfo.Name)
+                    sCombString = String.Format(m_oResMgr.GetString("CannotReadKB"), it.FileInfo.Name)
                     MsgBox(sCombString, MsgBoxStyle.Exclamation, m_IOEM.MsgBoxTitle)
                     e.NewValue = e.CurrentValue
                     Exit Sub

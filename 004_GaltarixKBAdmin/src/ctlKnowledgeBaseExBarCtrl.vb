@@ -103,7 +103,7 @@ Public Class ctlKnowledgeBaseExBarCtrl
       oItem.Text = m_oResMgr.GetString("DocCount") & "?"
 
       oItem = oDetailsGroup.Items("Algorithm")
-      oItem.Text = m_oResMgr.GetString("Algoritm")
+      oItem.Text = m_oResMgr.GetString("Algorithm")
 
       oItem = oDetailsGroup.Items("Owner")
       oItem.Text = m_oResMgr.GetString("Owner")
@@ -288,6 +288,7 @@ Public Class ctlKnowledgeBaseExBarCtrl
       If bInvalidKnowledgeSet Then
         ' Path.GetFileName yields the new folder name, which becomes the class default.
         m_oClass.DefaultTrainingFolder = Path.GetFileName(sNewTrnFolder)
+        RaiseEvent ProjectChanged()
       End If
     Catch ex As Exception
       Dim sMsg As String = String.Format(m_oResMgr.GetString("ErrorFailedRenameTrainingFolder"), e.Item.Tag, ex.Message)
@@ -856,7 +857,7 @@ Public Class ctlKnowledgeBaseExBarCtrl
 
     Dim nDocCount As Integer
     nDocCount = GetDocumentCount(oKItem.Tag)
-    oDetailsGroup.Items("TrainFolderDocumentCount").Visible = False
+    oDetailsGroup.Items("TrainFolderDocumentCount").Visible = True
     oDetailsGroup.Items("TrainFolderDocumentCount").Text = m_oResMgr.GetString("LabelDocumentCount") & " " & nDocCount.ToString
     If nDocCount = 0 Then
       oDetailsGroup.Items("Invalid").Visible = False

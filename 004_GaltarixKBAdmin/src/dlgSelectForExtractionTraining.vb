@@ -18,8 +18,8 @@ Public Class dlgSelectForExtractionTraining
     End Sub
 
     ''' <summary>
-    ''' Returns the chosen class on OK and Nothing otherwise; bChanged is written only on OK, so on
-    ''' Cancel it keeps whatever the caller passed in.
+    ''' Returns the chosen class on OK and Nothing otherwise, also on OK with no class chosen;
+    ''' bChanged is written only with a class, so on Cancel it keeps whatever the caller passed in.
     ''' </summary>
     Public Function GetExtractionClass(ByVal pOwner As Form, _
                                     ByVal oProject As Cascade.Project.CscProject, _
@@ -34,7 +34,7 @@ Public Class dlgSelectForExtractionTraining
         m_bOnInit = False
 
 
-        If ShowDialog(pOwner) = Windows.Forms.DialogResult.OK Then
+        If ShowDialog(pOwner) = Windows.Forms.DialogResult.OK AndAlso cmbClasses.SelectedItem IsNot Nothing Then
             bChanged = m_bDirty
             GetExtractionClass = oProject.ClassByName(cmbClasses.SelectedItem.ToString())
         Else

@@ -235,7 +235,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Returns No when there is nothing to save, so callers go on without a prompt. It returns
     ''' Cancel when the user cancels the prompt, or when the save is stopped at the validation
-    ''' question.
+    ''' question or fails.
     ''' </summary>
     Private Function AskForSavingProject() As MsgBoxResult
         Dim Answer As MsgBoxResult
@@ -284,10 +284,12 @@ Partial Public Class frmMain
         Try
             m_oProject.Save(Filename)
             ProjectModified(False)
+            PushRecentProject(Filename)
         Catch ex As System.Exception
             Call MessageBox.Show(ex.Message, m_IOEM.MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            ' A failed save counts as cancelled, so callers keep the unsaved project.
+            SaveProject = MsgBoxResult.Cancel
         End Try
-        PushRecentProject(Filename)
 
         DisplayStatusMessage("")
     End Function
@@ -453,6 +455,9 @@ Partial Public Class frmMain
                 If m_oProject.BaseClasses.Count <> 0 Then
                     sINVOICE_BASECLASS = m_oProject.BaseClasses(1).Name
                     m_oExtrTrainClass = m_oProject.BaseClasses(1)
+                Else
+                    ' Without a base class there is no training class; the load is aborted below.
+                    Throw New System.Exception(String.Format(m_oResMgr.GetString("InfoProjectHasNoClasses"), m_IOEM.MsgBoxTitle))
                 End If
             End If
 
@@ -470,6 +475,7 @@ Partial Public Class frmMain
         Catch ex As System.Exception
             Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Information, m_IOEM.MsgBoxTitle)
+            ReleaseLock()
             DisableMenuItems()
             DisplayStatusMessage("")
             StatusBar1.Panels("Info").Appearance.Image = Nothing

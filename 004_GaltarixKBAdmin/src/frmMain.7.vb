@@ -277,13 +277,14 @@ Partial Public Class frmMain
         ' be cleared.
         If Not oExtractionClass Is Nothing And bClearDocumentsAccepted Then
             ' m_oExtrTrainClass and sINVOICE_BASECLASS are only replaced after the new class has
-            ' been initialized. If that throws, the previous class is initialized again and stays
-            ' in use, and the exception is not shown.
+            ' been initialized. If that throws, the exception is shown and the previous class is
+            ' initialized again and stays in use.
             Try
                 InitializeExtractionClass(oExtractionClass)
                 m_oExtrTrainClass = oExtractionClass
                 sINVOICE_BASECLASS = m_oExtrTrainClass.Name
             Catch ex As Exception
+                Galtarix.Shared.dlgErrorMessage.ShowErrorEx(ex, "", "", False)
                 InitializeExtractionClass(m_oExtrTrainClass)
             End Try
         End If
@@ -484,7 +485,12 @@ Partial Public Class frmMain
 
         ' Extract the document
         Dim sClassName As String = Nothing
-        ExtractDocument(oXDoc, m_oProject, sClassName)
+        Try
+            ExtractDocument(oXDoc, m_oProject, sClassName)
+        Catch ex As Exception
+            ' Shown here, so the cursor and the extract commands below are restored.
+            Galtarix.Shared.dlgErrorMessage.ShowErrorEx(ex, "", "", False)
+        End Try
 
         Me.CtlReferenceSetExBarCtrl1.ExtractionClassName = sClassName
 
@@ -673,10 +679,10 @@ Partial Public Class frmMain
 
     Private Function GetFieldDef(ByVal sClassName As String, _
                                         ByVal sFieldName As String) As Galtarix.Cascade.Project.CscFieldDef
-        Dim oClass As CscClass = Me.m_oProject.ClassByName(sINVOICE_BASECLASS)
+        Dim oClass As CscClass = Me.m_oProject.ClassByName(sClassName)
 
-        ' The field is looked up in the class named by sINVOICE_BASECLASS. Nothing is returned
-        ' when that class has no field with this name.
+        ' The field is looked up in the class named by sClassName. Nothing is returned when that
+        ' class has no field with this name.
         If oClass.Fields.ItemExists(sFieldName) Then
             Return oClass.Fields.ItemByName(sFieldName)
         End If

@@ -123,10 +123,10 @@ Partial Public Class frmMain
 
 
         m_ILocatorDlg = Nothing
-        m_ILocatorDlg = New Galtarix.Locator.Table.dlgLocTable
         If CtlDocEditor1.XDocument Is Nothing Then
             Exit Sub
         End If
+        m_ILocatorDlg = New Galtarix.Locator.Table.dlgLocTable
 
         Dim imethodRegistry As Galtarix.Cascade.Project.CscExtractionMethodRegistry
         Dim sTypeKey As String

@@ -29,12 +29,13 @@ Public Module modColorLabel
     Public BRUSH_GRADIENT As System.Drawing.Drawing2D.LinearGradientBrush
 
     ''' <summary>
-    ''' Rebuilds the palette only when the ActiveCaption colour has changed. Each known theme is
-    ''' matched by exact R, G and B values. A caption colour that differs in any one channel falls
-    ''' through to the default branch.
+    ''' Builds the palette once, then again only when the ActiveCaption colour has changed. Each
+    ''' known theme is matched by exact R, G and B values. A caption colour that differs in any one
+    ''' channel falls through to the default branch.
     ''' </summary>
     Public Sub RefreshColors()
-        If m_LastActiveCaptionColorRed = System.Drawing.SystemColors.ActiveCaption.R And _
+        If Not BIG_LABEL_COL_BG_1.IsEmpty And _
+           m_LastActiveCaptionColorRed = System.Drawing.SystemColors.ActiveCaption.R And _
            m_LastActiveCaptionColorGreen = System.Drawing.SystemColors.ActiveCaption.G And _
            m_LastActiveCaptionColorBlue = System.Drawing.SystemColors.ActiveCaption.B Then
             Exit Sub
@@ -149,10 +150,12 @@ Public Module modColorLabel
             Start = New Point(0, 0)
             ' Both points share X = 0, so the gradient runs vertically over the label height.
             Ending = New Point(0, Label.Height)
+            If BRUSH_GRADIENT IsNot Nothing Then BRUSH_GRADIENT.Dispose()
             BRUSH_GRADIENT = New Drawing2D.LinearGradientBrush(Start, Ending, BIG_LABEL_COL_BG_1, BIG_LABEL_COL_BG_2)
             Bitmap = New Bitmap(Label.Width, Label.Height, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
             oGraphic = System.Drawing.Graphics.FromImage(Bitmap)
             oGraphic.FillRectangle(BRUSH_GRADIENT, New Rectangle(0, 0, Label.Width, Label.Height))
+            oGraphic.Dispose()
             Label.Image = Bitmap
         Catch ex As Exception
 

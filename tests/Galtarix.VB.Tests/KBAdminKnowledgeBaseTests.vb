@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports System.Xml.Linq
 Imports Galtarix.Cascade.InvoiceLoc
@@ -83,6 +84,10 @@ Partial Public Class KBAdminProjectTests
         Assert.Equal("Invalid", oDetails("State").Text)
         Assert.Equal(oBroken.SubItems(4).Text, oDetails("Description").Text)
         Assert.NotEqual("", oDetails("Description").Text)
+
+        ' A click on the Owner header sorts by it, the unreadable file with no owner first.
+        GetType(ListView).GetMethod("OnColumnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(KnowledgeBaseList(frm), {New ColumnClickEventArgs(6)})
+        Assert.Equal("broken.kbi", KnowledgeBaseList(frm).Items(0).Text)
         frm.Close()
     End Sub
 

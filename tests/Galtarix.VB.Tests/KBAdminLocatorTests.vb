@@ -79,7 +79,7 @@ Partial Public Class KBAdminProjectTests
         Assert.Empty(frm.OwnedForms)
         Assert.Equal(eMode, DocEditor(frm).DisplayMode)
         Assert.False(frm.Text.EndsWith("*"))
-        ' The dialog left unstarted is told of each new current document.
+        ' No dialog is left behind to be told of the next document.
         CheckFolder(frm, "")
         TrainsetFolder(frm).GotoNextDoc()
         Assert.Equal(Path.Combine(sFolder, "b.xdc"), TrainsetFolder(frm).GetCurrentXDocFilename())

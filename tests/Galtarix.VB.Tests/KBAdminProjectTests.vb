@@ -173,6 +173,53 @@ Public Class KBAdminProjectTests
         Assert.False(File.Exists(LockFile("Empty")))
     End Sub
 
+    ''' <summary>
+    ''' File > Exit, as its menu item runs it, with the project changed; Yes to saving, which fails.
+    ''' </summary>
+    <Fact>
+    Public Sub ExitAsksToSaveTheChangesAndAFailedSaveKeepsTheWindowOpen()
+        Dim sFile As String = WriteProject("Credit", {"Date"})
+        Dim frm As frmMain = OpenWindow(sFile)
+        frm.ProjectModified(True)
+        ' A folder in the project file's place, so saving it fails.
+        File.Delete(sFile)
+        Directory.CreateDirectory(sFile)
+
+        Using oBoxes As New ModalBoxes(Function(f) DialogResult.Yes)
+            GetType(frmMain).GetMethod("UltraToolbarsManager1_ToolClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {Nothing, New ToolClickEventArgs(Tool(frm, "Exit"))})
+            Assert.Equal(2, oBoxes.Seen.Count)
+            Assert.Equal("Do you want to save the current project?", oBoxes.Seen(0))
+        End Using
+        Assert.True(frm.Visible)
+        Assert.EndsWith("*", frm.Text)
+
+        Directory.Delete(sFile)
+        CloseUnsaved(frm)
+    End Sub
+
+    ''' <summary>
+    ''' A file that is no project, and an invoice project without a base class to train.
+    ''' </summary>
+    <Fact>
+    Public Sub ProjectThatCannotBeOpenedIsReportedAndLeavesNoLock()
+        Dim sBroken As String = Path.Combine(m_sDir, "Broken.fpr")
+        File.WriteAllText(sBroken, "not a project")
+        Dim sInvoice As String = Path.Combine(m_sDir, "Plain.fpr")
+        Call <Project InvoiceProject="true"><Class ID="1" Name="Invoice"><Field Name="Total"/></Class></Project>.Save(sInvoice)
+        Dim frm As frmMain = OpenWindow("")
+
+        Using oBoxes As New ModalBoxes(Function(f) DialogResult.OK)
+            LoadProject(frm, sBroken, False)
+            LoadProject(frm, sInvoice, False)
+            Assert.Equal(2, oBoxes.Seen.Count)
+            Assert.Equal("The project holds no classes. " & modMain.m_IOEM.MsgBoxTitle & " cannot work with it.", oBoxes.Seen(1))
+        End Using
+        Assert.False(File.Exists(LockFile("Broken")))
+        Assert.False(File.Exists(LockFile("Plain")))
+        Assert.False(Tool(frm, "Save Project").SharedProps.Enabled)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub RecentProjectsKeepTheTenLastOpenedNewestFirst()
         Dim asFiles As String() = Enumerable.Range(0, 11).Select(Function(i) WriteProject("P" & i, {"Date"})).ToArray()

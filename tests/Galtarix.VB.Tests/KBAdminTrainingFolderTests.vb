@@ -53,6 +53,8 @@ Partial Public Class KBAdminProjectTests
         Dim oItem As UltraExplorerBarItem = CheckFolder(frm, "Batch1")
         Dim oFolder As IDocFolder = TrainsetFolder(frm)
         Assert.Equal("Batch1 (4)", oItem.Text)
+        Dim oDetails As UltraExplorerBarItemsCollection = CType(frm.Controls.Find("uebKnowledge", True)(0), UltraExplorerBar).Groups("Details").Items
+        Assert.Equal({True, False}, {oDetails("Valid").Visible, oDetails("Invalid").Visible})
         Assert.Equal(4, oFolder.GetDocCount())
         Assert.Equal(0, oFolder.GetCurrentDocIndex())
         Assert.Equal(Path.Combine(sFolder, "a.xdc"), oFolder.GetCurrentXDocFilename())

@@ -167,6 +167,13 @@ Partial Public Class KBAdminProjectTests
         Assert.True(FolderItems(frm).Exists("TrainFolder_Spring"))
         Assert.False(FolderItems(frm).Exists("TrainFolder_Batch1"))
         Assert.True(FolderItems(frm)("KnowledgeBases").Checked)
+
+        ' For a class name the project does not hold, OK with no class chosen chooses none.
+        Dim oProject As New Galtarix.Cascade.Project.CscProjectClass
+        oProject.Load(Path.Combine(m_sDir, "Credit.fpr"))
+        Using oBoxes As New ModalBoxes(Function(f) DialogResult.OK)
+            Assert.Null(New dlgSelectForExtractionTraining().GetExtractionClass(frm, oProject, "Receipt", False))
+        End Using
         CloseUnsaved(frm)
     End Sub
 
