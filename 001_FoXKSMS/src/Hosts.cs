@@ -262,10 +262,9 @@ namespace FoX.KSMS
 
 
                 TimeSpan cTimeSpan = cR.Subtract( cL );
-                // The elapsed time is measured from before the first Join, not from the previous
-                // one. The remainder therefore shrinks by the total time so far on each pass and
-                // drops faster than the real time left.
-                nCalculatedTimeout -= Math.Abs( (int) cTimeSpan.TotalMilliseconds );
+                // The elapsed time is measured from before the first Join, so the remainder is the
+                // budget less the total time so far.
+                nCalculatedTimeout = m_PingTimeOut - Math.Abs( (int) cTimeSpan.TotalMilliseconds );
                 // Join needs a non-negative timeout, so the remainder is held at zero rather than
                 // allowed to go negative.
                 if( nCalculatedTimeout < 0 )

@@ -70,7 +70,8 @@ namespace Galtarix.Server.Scheduler
         public void SetTargetBatchCount(int NewValue)
         {
             // Clamp first so the logged difference and the number of proxies started both use the
-            // limited value.
+            // limited value; under the lock, so worker threads never read the unclamped value.
+            m_Mutex.WaitOne();
             m_TargetBatchCount = NewValue;
             LimitTargetBatchCount();
             if (m_TargetBatchCount != NewValue)
@@ -80,6 +81,7 @@ namespace Galtarix.Server.Scheduler
             // Only growth is acted on here; a negative difference just lowers the target, and
             // surplus proxies remove themselves via MustStopProxy after their current batch.
             int Difference = m_TargetBatchCount - m_ActiveProxyPool.Count;
+            m_Mutex.ReleaseMutex();
             if (Difference > 0)
             {
                 //noch nicht ausgelastet
@@ -186,10 +188,11 @@ namespace Galtarix.Server.Scheduler
             do
             {
                 // Polls once per second until every worker thread has removed its proxy from the
-                // active pool; this blocks indefinitely if a worker never reaches MustStopProxy.
+                // active pool and each removed proxy has been stopped on the thread pool; this
+                // blocks indefinitely if a worker never reaches MustStopProxy.
                 Thread.Sleep(1000);
                 m_Mutex.WaitOne();
-                iCount = m_ActiveProxyPool.Count;
+                iCount = m_ActiveProxyPool.Count + m_StoppedProxyPool.Count;
                 m_Mutex.ReleaseMutex();
             }
             while (iCount > 0);
@@ -257,10 +260,7 @@ namespace Galtarix.Server.Scheduler
         /// <returns>new unique id for a batch processing proxy</returns>
         private int GetNextId()
         {
-            Interlocked.Increment(ref m_Id);
-            // Reads the field again instead of using Increment's return value, so two concurrent
-            // callers could both get the later value.
-            return m_Id;
+            return Interlocked.Increment(ref m_Id);
         }
 
         /// <summary>

@@ -111,6 +111,10 @@ namespace Galtarix.Server.Scheduler
         {
             try
             {
+                if (m_Process != null)
+                {// the process of a restarted worker has been ended before
+                    m_Process.Dispose();
+                }
                 m_Process = new Process();
                 m_Process.StartInfo.FileName = m_BatchProcessingProcessPath;
                 m_Process.StartInfo.Arguments = m_PipeName;
@@ -398,9 +402,16 @@ namespace Galtarix.Server.Scheduler
                             SchedulerHelperClass.NumberOfAutomaticRestartsOfMailroomProcessWithError.Increment();
                         }
                         catch { }
-                        // If Restart itself throws, the exception leaves the loop and is logged in
-                        // RunLoop without the proxy leaving the pool.
-                        Restart();
+                        try
+                        {
+                            Restart();
+                        }
+                        catch (Exception oRestartErr)
+                        {// a worker that cannot be restarted leaves the pool
+                            m_Logger.LogBatchProcessingProxy(LogLevel.LOG_ERROR, m_Id, oRestartErr.Message);
+                            bTerminationRequested = m_BatchProcessingManager.MustStopProxy(m_Id, true);
+                            break;
+                        }
                     }
                     else
                     {
