@@ -127,7 +127,10 @@ namespace Galtarix.Server.Scheduler
             {
                 m_Logger.LogSessionManager(LogLevel.LOG_DEBUG, "Begin: Close Session with ID: " + SessionID.ToString());
                 // Removing an unknown id does nothing; pending waiters keep their reference to the
-                // session proxy.
+                // session proxy, whose client process handle is released here.
+                BatchSessionProxy BSP;
+                if (m_vBPProxies.TryGetValue(SessionID, out BSP))
+                    BSP.Close();
                 m_vBPProxies.Remove(SessionID);
 
             }

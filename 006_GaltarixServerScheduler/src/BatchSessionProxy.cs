@@ -76,6 +76,15 @@ namespace Galtarix.Server.Scheduler
         }
 
         /// <summary>
+        /// Releases the client process handle and its exit listener when the session is closed.
+        /// </summary>
+        public void Close()
+        {
+            m_Process.Exited -= new EventHandler(SessionProcess_Exited);
+            m_Process.Dispose();
+        }
+
+        /// <summary>
         /// Passes a new task belonging to the related session to the session's task list.
         /// </summary>
         public void Add(InternalSchedulerTask oTask)
