@@ -42,7 +42,7 @@ namespace Galtarix.Server.Scheduler
         private void SessionProcess_Exited(object sender, EventArgs e)
         {
             if (BatchSessionProxyExited != null)
-                BatchSessionProxyExited((object)this, m_SessionId);
+                BatchSessionProxyExited(this, m_SessionId);
         }
 
         /// <summary>
@@ -168,8 +168,7 @@ namespace Galtarix.Server.Scheduler
 
                         // After 30 s without a signal the caller receives a placeholder task with
                         // an error code and ids of -1 instead of null.
-                        InternalSchedulerTask timeout = new InternalSchedulerTask(new SchedulerTask() { ErrorCode = eReturnCode.BATCH_PROC_INTERNAL_ERROR }, -1, -1, false, false);
-                        return (timeout);
+                        return new InternalSchedulerTask(new SchedulerTask() { ErrorCode = eReturnCode.BATCH_PROC_INTERNAL_ERROR }, -1, -1, false, false);
                     } //if (bRet)
                 } //if (oTask == null)
             }
