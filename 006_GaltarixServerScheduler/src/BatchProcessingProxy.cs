@@ -294,15 +294,15 @@ namespace Galtarix.Server.Scheduler
         {
             // Any exception escaping the loop is logged here so it does not end the service
             // process as an unhandled thread exception.
-            BatchProcessingProxy obj = parameter as BatchProcessingProxy;
+            BatchProcessingProxy Proxy = parameter as BatchProcessingProxy;
 
             try
             {
-                obj.BatchLoop();
+                Proxy.BatchLoop();
             }
             catch (Exception oErr)
             {
-                SchedulerLogger.GetInstance().LogBatchProcessingProxy(LogLevel.LOG_ERROR, obj.m_Id, oErr.Message);
+                SchedulerLogger.GetInstance().LogBatchProcessingProxy(LogLevel.LOG_ERROR, Proxy.m_Id, oErr.Message);
             }
         }
 
