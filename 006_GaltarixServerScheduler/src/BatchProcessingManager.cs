@@ -153,11 +153,11 @@ namespace Galtarix.Server.Scheduler
 
             // Holds the unclamped initial target only so the log can show the change, e.g. 2 -> 1
             // when Max=1.
-            int Difference = m_TargetBatchCount;
+            int InitialTargetBatchCount = m_TargetBatchCount;
             LimitTargetBatchCount();
-            if (m_TargetBatchCount != Difference)
+            if (m_TargetBatchCount != InitialTargetBatchCount)
             {
-                m_Logger.LogBatchProcessingManager(LogLevel.LOG_DEBUG, string.Format("TargetBPPCount out of limits: {0} -> {1}, Min={2}, Max={3}", Difference, m_TargetBatchCount, m_MinBatches, m_MaxBatches));
+                m_Logger.LogBatchProcessingManager(LogLevel.LOG_DEBUG, string.Format("TargetBPPCount out of limits: {0} -> {1}, Min={2}, Max={3}", InitialTargetBatchCount, m_TargetBatchCount, m_MinBatches, m_MaxBatches));
             }
             CreateBatchProcessingProxies(m_TargetBatchCount);
             m_Logger.LogBatchProcessingManager(LogLevel.LOG_DEBUG, "End BatchProcessingManager.Start()");
@@ -177,9 +177,9 @@ namespace Galtarix.Server.Scheduler
             m_MaxBatches = 0;
             m_MinBatches = 0;
             
-            foreach (KeyValuePair<int, BatchProcessingProxy> Value in this.m_ActiveProxyPool)
+            foreach (KeyValuePair<int, BatchProcessingProxy> Entry in this.m_ActiveProxyPool)
             {
-                Value.Value.RequestStop();
+                Entry.Value.RequestStop();
             }
             m_Mutex.ReleaseMutex();
 
@@ -200,9 +200,9 @@ namespace Galtarix.Server.Scheduler
             m_Mutex.WaitOne();
             // After the wait the active pool is normally empty, so this only reaches proxies that
             // were still present when the poll ended.
-            foreach (KeyValuePair<int, BatchProcessingProxy> Value in this.m_ActiveProxyPool)
+            foreach (KeyValuePair<int, BatchProcessingProxy> Entry in this.m_ActiveProxyPool)
             {
-                Value.Value.Stop();
+                Entry.Value.Stop();
             }
             m_Mutex.ReleaseMutex();
             
