@@ -20,27 +20,22 @@ namespace FoX.KSMS
         public Galtarix.KSMS.ClientInterface.KSMSQueryProxy GetProxy()
         {
             // With no mode given, any host serving at least one of the four modes may be chosen.
-            Galtarix.KSMS.ClientInterface.KSMSQueryProxy Proxy = GetProxy( eDBExecutionMode.eExecMode_KV | eDBExecutionMode.eExecMode_KP | eDBExecutionMode.eExecMode_KC | eDBExecutionMode.eExecMode_KVS );
-            return Proxy;
+            return GetProxy( eDBExecutionMode.eExecMode_KV | eDBExecutionMode.eExecMode_KP | eDBExecutionMode.eExecMode_KC | eDBExecutionMode.eExecMode_KVS );
         }
 
         public Galtarix.KSMS.ClientInterface.KSMSQueryProxy GetProxy( eDBExecutionMode eMode )
         {
-            Host cHost = GetHost( eMode );
-            Galtarix.KSMS.ClientInterface.KSMSQueryProxy Proxy = cHost.GetProxy();
-            return Proxy;
+            return GetHost( eMode ).GetProxy();
         }
 
         public Host GetHost( int nIndex )
         {
-            Host cHost = m_plHosts[ nIndex ];
-            return cHost;
+            return m_plHosts[ nIndex ];
         }
 
         public Host GetHost( eDBExecutionMode eMode )
         {
-            Host cHost = GetHost( eMode, -1 );
-            return cHost;
+            return GetHost( eMode, -1 );
         }
 
         public Host GetHost( eDBExecutionMode eMode, int nHostIndex )
@@ -120,8 +115,7 @@ namespace FoX.KSMS
 
         public int GetHostCount()
         {
-            int nCount = m_plHosts.Count;
-            return nCount;
+            return m_plHosts.Count;
         }
 
         public void AddHost( string sHostname, int nPort, eDBExecutionMode eMode, string sInstance )
@@ -234,8 +228,7 @@ namespace FoX.KSMS
                 {
                     ParameterizedThreadStart dChildThreadStart = new ParameterizedThreadStart( PingThread );
                     Thread cThread = new Thread( dChildThreadStart );
-                    int id = cHost.GetPort();
-                    cThread.Name = "Ping: " + cHost.GetHostname() + ":" + id.ToString();
+                    cThread.Name = "Ping: " + cHost.GetHostname() + ":" + cHost.GetPort().ToString();
                     plOfWorkingThreads.Add( cThread );
                     cThread.Start( cHost );
                 }
@@ -363,11 +356,7 @@ namespace FoX.KSMS
 
         public string GetContext( string sDatabaseName )
         {
-            string sContext = null;
-
-            sContext =
-                m_sHostname + ";" + m_nPort + ";" + m_sInstanceName + ";" + sDatabaseName;
-            return sContext;
+            return m_sHostname + ";" + m_nPort + ";" + m_sInstanceName + ";" + sDatabaseName;
         }
 
         static public string GetDatabasenameFromContext( string sContext )
