@@ -235,8 +235,8 @@ namespace FoX.KSMS
             }
             nCalculatedTimeout = m_PingTimeOut;
 
-            DateTime cL;
-            cL = DateTime.Now;
+            DateTime cStart;
+            cStart = DateTime.Now;
             // Each Join gets only what remains of the shared budget, so all pings together wait at
             // most about m_PingTimeOut ms, not that much per thread. Example: budget 10000, first
             // join returns after 3000 ms, the second thread may wait 7000 ms.
@@ -250,11 +250,11 @@ namespace FoX.KSMS
                     nCalculatedTimeout = 0;
                 }
 
-                DateTime cR;
-                cR = DateTime.Now;
+                DateTime cNow;
+                cNow = DateTime.Now;
 
 
-                TimeSpan cTimeSpan = cR.Subtract( cL );
+                TimeSpan cTimeSpan = cNow.Subtract( cStart );
                 // The elapsed time is measured from before the first Join, so the remainder is the
                 // budget less the total time so far.
                 nCalculatedTimeout = m_PingTimeOut - Math.Abs( (int) cTimeSpan.TotalMilliseconds );
