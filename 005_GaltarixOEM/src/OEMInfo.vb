@@ -533,17 +533,17 @@ Public Class OEMInfo
 		End If
 
 		' create instance
-		Dim objT As Object
+		Dim objInstance As Object
 		Try
 			' The type needs a public parameterless constructor. Any exception thrown by its
 			' constructor is reported here as a create-instance failure.
-			objT = Activator.CreateInstance(objType)
+			objInstance = Activator.CreateInstance(objType)
 		Catch Ex As System.Exception
 			sMsg = String.Format(My.Resources.clsOEMInfo_lng.ErrorCreateInstanceFailed, DllName & "." & sTypename) & vbNewLine & Ex.Message
 			Throw New System.Exception(sMsg)
 		End Try
 
-		Return objT
+		Return objInstance
 	End Function
 
 	Public Function InitKBAdministrationResources(ByVal sResourcesPath As String, _
