@@ -166,7 +166,7 @@ Public Class ctlDocTrainingExBarCtrl
     End Sub
 
     Public Sub DisplayNewSamples()
-        Dim addString As Boolean
+        Dim bNextEnabled As Boolean
         Dim oItem As ListViewItem
         Dim oTrain As Galtarix.Mailroom.NewSamples.TrainDoc
         Dim sFilterString As String
@@ -225,18 +225,18 @@ Public Class ctlDocTrainingExBarCtrl
 
         lvwSelFolder.Focus()
 
-        ' addString is the "next enabled" flag: true only when there is more than one sample.
-        ' Index -1 tells listeners the list is empty.
+        ' Next is enabled only when there is more than one sample. Index -1 tells listeners the
+        ' list is empty.
         If (m_DocCount > 1) Then
-            addString = True
+            bNextEnabled = True
         Else
-            addString = False
+            bNextEnabled = False
         End If
 
         If (m_DocCount > 0) Then
-            RaiseEvent CurrentDocumentChanged(0, False, addString)
+            RaiseEvent CurrentDocumentChanged(0, False, bNextEnabled)
         Else
-            RaiseEvent CurrentDocumentChanged(-1, False, addString)
+            RaiseEvent CurrentDocumentChanged(-1, False, bNextEnabled)
         End If
 
         m_bNewSamplesLoaded = True

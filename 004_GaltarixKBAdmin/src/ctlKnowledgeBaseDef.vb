@@ -788,18 +788,18 @@ Public Class ctlKnowledgeBaseDef
     End Sub
 
     Private Sub lviewKnowledgeBases_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lviewKnowledgeBases.ColumnClick
-        Dim s As ListViewItemComparer
+        Dim oSorter As ListViewItemComparer
 
-        s = CType(lviewKnowledgeBases.ListViewItemSorter, ListViewItemComparer)
-        If Not s Is Nothing Then
+        oSorter = CType(lviewKnowledgeBases.ListViewItemSorter, ListViewItemComparer)
+        If Not oSorter Is Nothing Then
             ' Clicking a new column keeps the current direction. Clicking the same column again
             ' flips between ascending and descending.
-            If s.col <> e.Column Then
-                s.col = e.Column
-            ElseIf s.Sorting = Windows.Forms.SortOrder.Ascending Then
-                s.Sorting = Windows.Forms.SortOrder.Descending
+            If oSorter.col <> e.Column Then
+                oSorter.col = e.Column
+            ElseIf oSorter.Sorting = Windows.Forms.SortOrder.Ascending Then
+                oSorter.Sorting = Windows.Forms.SortOrder.Descending
             Else
-                s.Sorting = Windows.Forms.SortOrder.Ascending
+                oSorter.Sorting = Windows.Forms.SortOrder.Ascending
             End If
         End If
         lviewKnowledgeBases.Sort()

@@ -278,14 +278,14 @@ Public Class ctlKnowledgeBaseExBarCtrl
     Dim sNewTrnFolder As String = m_sTrainingBasePath & "\" & e.EditedText
     ' Default status is looked up under the old name before the move, so the class property can
     ' follow the rename.
-    Dim bInvalidKnowledgeSet As Boolean = IsTrainFolderDefault(e.Item.Tag)
+    Dim bWasDefault As Boolean = IsTrainFolderDefault(e.Item.Tag)
 
     Try
       Directory.Move(sOldTrnFolder, sNewTrnFolder)
 
       ' if the current trainset was the default folder, set the new name in
       ' class properties
-      If bInvalidKnowledgeSet Then
+      If bWasDefault Then
         ' Path.GetFileName yields the new folder name, which becomes the class default.
         m_oClass.DefaultTrainingFolder = Path.GetFileName(sNewTrnFolder)
         RaiseEvent ProjectChanged()

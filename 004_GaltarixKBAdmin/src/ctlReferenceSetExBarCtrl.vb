@@ -432,8 +432,8 @@ Public Class ctlReferenceSetExBarCtrl
 
     Private Sub lvwSelFolder_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvwSelFolder.SelectedIndexChanged
         Dim lvitem, lvLitem As System.Windows.Forms.ListViewItem, Fullname As String
-        Dim bMoreThanOneDoc As Boolean
-        Dim bNotLastDoc As Boolean
+        Dim bPrevEnabled As Boolean
+        Dim bNextEnabled As Boolean
 
         If Me.lvwSelFolder.SelectedIndices.Count > 0 Then
             lvitem = Me.lvwSelFolder.SelectedItems(0)
@@ -449,21 +449,19 @@ Public Class ctlReferenceSetExBarCtrl
             RefreshCurrentDocState()
 
             m_DocIndex = lvitem.Index
-            ' This flag means a previous document exists and is passed as bPrevEnabled.
-            ' bNotLastDoc is passed as bNextEnabled.
             If m_DocIndex > 0 Then
 
-                bMoreThanOneDoc = True
+                bPrevEnabled = True
 
             Else
-                bMoreThanOneDoc = False
+                bPrevEnabled = False
             End If
             If m_DocIndex < m_DocCount - 1 Then
-                bNotLastDoc = True
+                bNextEnabled = True
             Else
-                bNotLastDoc = False
+                bNextEnabled = False
             End If
-            RaiseEvent CurrentDocumentChanged(m_DocIndex, bMoreThanOneDoc, bNotLastDoc)
+            RaiseEvent CurrentDocumentChanged(m_DocIndex, bPrevEnabled, bNextEnabled)
         Else
             For Each lvLitem In Me.lvwSelFolder.Items
                 lvLitem.BackColor = Color.Transparent
@@ -541,8 +539,8 @@ Public Class ctlReferenceSetExBarCtrl
         ' Walk backwards so that RemoveRefFolder does not shift the indices still to be checked.
         ' Folders that no longer exist are dropped from the settings.
         For i As Integer = m_oReferenceSettings.LastRefFolderCount - 1 To 0 Step -1
-            Dim newExportFolder As String = m_oReferenceSettings(i)
-            If Not System.IO.Directory.Exists(newExportFolder) Then
+            Dim sRefFolder As String = m_oReferenceSettings(i)
+            If Not System.IO.Directory.Exists(sRefFolder) Then
                 m_oReferenceSettings.RemoveRefFolder(i)
             End If
         Next
@@ -550,10 +548,10 @@ Public Class ctlReferenceSetExBarCtrl
         ' Entries are appended after node 0 in settings order, so node 1 is always the first
         ' remaining settings entry.
         For i As Integer = 0 To m_oReferenceSettings.LastRefFolderCount - 1
-            Dim newExportFolder As String = m_oReferenceSettings(i)
-            Dim s As New TreeNode(newExportFolder, 3, 3)
-            s.Tag = newExportFolder
-            tvwDocFolder.Nodes.Insert(tvwDocFolder.Nodes.Count, s)
+            Dim sRefFolder As String = m_oReferenceSettings(i)
+            Dim oNode As New TreeNode(sRefFolder, 3, 3)
+            oNode.Tag = sRefFolder
+            tvwDocFolder.Nodes.Insert(tvwDocFolder.Nodes.Count, oNode)
         Next
     End Sub
 

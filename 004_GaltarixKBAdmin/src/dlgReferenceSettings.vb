@@ -92,7 +92,7 @@ Public Class dlgReferenceSettings
     End Sub
 
     Private Sub InitializeFields()
-        Dim oIndex As Integer
+        Dim iIndex As Integer
         Dim oFieldItem As clsReferenceSettings.clsRefFieldItem
         Dim sFieldName As String
         Dim bChecked As Boolean
@@ -101,8 +101,8 @@ Public Class dlgReferenceSettings
         chklbFields.Items.Clear()
 
         'Fill list with Field names 
-        For oIndex = 0 To m_oExtrTrainClass.Fields.Count - 1
-            sFieldName = m_oExtrTrainClass.Fields.Item(oIndex).Name
+        For iIndex = 0 To m_oExtrTrainClass.Fields.Count - 1
+            sFieldName = m_oExtrTrainClass.Fields.Item(iIndex).Name
             oFieldItem = m_oRefSettings.FieldItemByName(sFieldName)
             ' Fields with no stored entry start unchecked.
             bChecked = False
