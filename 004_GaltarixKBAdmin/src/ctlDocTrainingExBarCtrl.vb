@@ -276,7 +276,6 @@ Public Class ctlDocTrainingExBarCtrl
         If (lvwSelFolder.SelectedItems.Count > 0) Then
             Me.Cursor = Windows.Forms.Cursors.WaitCursor
             For Each oItem In lvwSelFolder.SelectedItems
-                Dim oTrainDC As Galtarix.Mailroom.NewSamples.TrainDoc = CType(oItem.Tag, Galtarix.Mailroom.NewSamples.TrainDoc)
                 Dim sXDCFilename As String = IO.Path.Combine(m_sNewSamplesDir, oItem.Text)
 
                 ' XDOC must exist!
@@ -295,7 +294,6 @@ Public Class ctlDocTrainingExBarCtrl
                 If Not bXDCIsValid Then
                     Dim sValErrorFilename As String = Locator.modExtrTrainSet.GetValidationErrorFilename(oXDC.FileName)
 
-                    Dim sToWrite As String = sError
                     Dim sw As System.IO.StreamWriter
 
                     ' The error file is overwritten rather than appended (append = False) and
@@ -463,7 +461,6 @@ Public Class ctlDocTrainingExBarCtrl
 
     Private Sub lvwSelFolder_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwSelFolder.SelectedIndexChanged
         Dim bNextEnabled As Boolean, bPrevEnabled As Boolean
-        Dim bError As Boolean = False
         Dim sFilename As String
         Dim oItem As ListViewItem
         Dim ex As Exception
@@ -486,7 +483,6 @@ Public Class ctlDocTrainingExBarCtrl
             Catch ex
                 dlgErrorMessage.ShowErrorEx(ex, "", m_oResMgr.GetString("ErrorLoadingXDoc"), False)
                 m_oCurXDoc = Nothing
-                bError = True
             End Try
 
             RaiseEvent OnDisplayDocument(m_oCurXDoc)
@@ -708,8 +704,6 @@ Public Class ctlDocTrainingExBarCtrl
     Private Sub InternalEditDocument()
         Dim EditResult As Galtarix.ProjectExtension.dlgEditDocument.eEditResult
         If (lvwSelFolder.SelectedItems.Count > 0) Then
-            Dim oItem As ListViewItem = lvwSelFolder.SelectedItems(0)
-            Dim oTrainDoc As Galtarix.Mailroom.NewSamples.TrainDoc = CType(oItem.Tag, Galtarix.Mailroom.NewSamples.TrainDoc)
             ' EditResult is ByRef and set by the handler. With no handler it keeps its default
             ' value and neither branch applies.
             RaiseEvent OnEditDocument(m_oCurXDoc, EditResult, True)
@@ -870,9 +864,7 @@ Public Class ctlDocTrainingExBarCtrl
         lvwSelFolder.Columns.Add(m_oResMgr.GetString("ColBatch"), ColWidth, HorizontalAlignment.Left)
         lvwSelFolder.Columns.Add(m_oResMgr.GetString("ColBatchClass"), ColWidth, HorizontalAlignment.Left)
         If (lvwSelFolder.ListViewItemSorter Is Nothing) Then
-            Dim oItemComparer As ListViewItemComparer
-            oItemComparer = New ListViewItemComparer(0)
-            lvwSelFolder.ListViewItemSorter = oItemComparer
+            lvwSelFolder.ListViewItemSorter = New ListViewItemComparer(0)
         End If
         SetTrainDocDetails(Nothing)
     End Sub

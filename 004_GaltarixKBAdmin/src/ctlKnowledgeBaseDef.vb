@@ -162,8 +162,6 @@ Public Class ctlKnowledgeBaseDef
         If lviewKnowledgeBases.SelectedItems.Count = 1 Then
             Dim it As ListViewItemTag = CType(lviewKnowledgeBases.SelectedItems.Item(0).Tag, ListViewItemTag)
             If Not it Is Nothing Then
-                ' get kb info entry corresponding to that file
-                Dim KBInfo As Galtarix.Cascade.Project.CscKnowledgeBaseInfo = it.KBInfo
                 Dim bInUse As Boolean = lviewKnowledgeBases.SelectedItems.Item(0).Checked
                 m_oKBExBar.UpdateKBDetails(it.FileInfo, it.KBInfo, it.ErrMsg, bInUse)
             End If

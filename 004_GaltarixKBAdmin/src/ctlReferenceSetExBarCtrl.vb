@@ -425,21 +425,18 @@ Public Class ctlReferenceSetExBarCtrl
         Me.lvwSelFolder.Columns.Add(m_oResMgr.GetString("ColFilename"), iColWidth, HorizontalAlignment.Left)
         Me.lvwSelFolder.Columns.Add(m_oResMgr.GetString("ColClassificationResult"), iColWidth, HorizontalAlignment.Left)
         If (Me.lvwSelFolder.ListViewItemSorter Is Nothing) Then
-            Dim rOrder As New ListViewItemComparer(0)
-            Me.lvwSelFolder.ListViewItemSorter = rOrder
+            Me.lvwSelFolder.ListViewItemSorter = New ListViewItemComparer(0)
         End If
     End Sub
 
     Private Sub lvwSelFolder_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvwSelFolder.SelectedIndexChanged
-        Dim lvitem, lvLitem As System.Windows.Forms.ListViewItem, Fullname As String
+        Dim lvitem, lvLitem As System.Windows.Forms.ListViewItem
         Dim bPrevEnabled As Boolean
         Dim bNextEnabled As Boolean
 
         If Me.lvwSelFolder.SelectedIndices.Count > 0 Then
             lvitem = Me.lvwSelFolder.SelectedItems(0)
             lvitem.BackColor = Color.LightGray
-
-            Fullname = m_BasePath + "\" + lvitem.Text
 
             ' The current document is set and displayed before its icon is computed. The icon
             ' therefore reflects any changes the OnDisplayDocument handlers made.
