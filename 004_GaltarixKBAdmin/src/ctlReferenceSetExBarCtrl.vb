@@ -530,9 +530,6 @@ Public Class ctlReferenceSetExBarCtrl
         End Try
         m_bDuringUpdate = False
 
-        For i As Integer = 0 To m_oReferenceSettings.LastRefFolderCount - 1
-        Next
-
         ' Walk backwards so that RemoveRefFolder does not shift the indices still to be checked.
         ' Folders that no longer exist are dropped from the settings.
         For i As Integer = m_oReferenceSettings.LastRefFolderCount - 1 To 0 Step -1
