@@ -869,15 +869,14 @@ Public Class ctlDocTrainingExBarCtrl
         SetTrainDocDetails(Nothing)
     End Sub
 
+    ''' <summary>
+    ''' Overloads hides Control.Refresh, so Me.Refresh() inside this control reloads the sample list
+    ''' and redraws the validation icons; it is not just a repaint.
+    ''' </summary>
     Public Overloads Sub Refresh() Implements IRefresh.Refresh
         Me.RefreshDocuments()
     End Sub
 
-    ''' <summary>
-    ''' Menu items reach this only through Refresh, which Overloads hides Control.Refresh. So
-    ''' Me.Refresh() here reloads the sample list and redraws the validation icons; it is not just a
-    ''' repaint.
-    ''' </summary>
     Private Sub uebOnLearn_GroupExpanded(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinExplorerBar.GroupEventArgs) Handles uebOnLearn.GroupExpanded
     End Sub
 

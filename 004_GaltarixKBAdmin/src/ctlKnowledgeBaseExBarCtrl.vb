@@ -1045,7 +1045,7 @@ Public Class ctlKnowledgeBaseExBarCtrl
   End Function
   ''' <summary>
   ''' Item keys are the folder name with a "TrainFolder_" prefix, e.g. "Batch1" gives
-  ''' "TrainFolder_Batch1"; the designer's default item uses the same scheme.
+  ''' "TrainFolder_Batch1" and the default folder "" gives "TrainFolder_".
   ''' </summary>
   Private Function GetTrainFolderKey(ByVal sFolder As String) As String
     Dim sKey As String
