@@ -340,14 +340,14 @@ Partial Public Class frmMain
         CtlDocTrainingExBarCtrl1.DeleteSamples()
     End Sub
 
-    Private Sub CtlDocTrainingExBarCtrl1_ActivateAddToTrainFolder(ByVal bFlag As Boolean) Handles CtlDocTrainingExBarCtrl1.ActivateAddToTrainFolder
+    Private Sub CtlDocTrainingExBarCtrl1_ActivateAddToTrainFolder(ByVal bEnable As Boolean) Handles CtlDocTrainingExBarCtrl1.ActivateAddToTrainFolder
         If Not m_oProject.ReadOnly Then
-            UltraToolbarsManager1.Tools("Add Document to Training Set").SharedProps.Enabled = bFlag
+            UltraToolbarsManager1.Tools("Add Document to Training Set").SharedProps.Enabled = bEnable
         End If
     End Sub
 
-    Private Sub CtlDocTrainingExBarCtrl1_ActivateExtractDocument(ByVal bFlag As Boolean) Handles CtlDocTrainingExBarCtrl1.ActivateExtractDocument
-        UltraToolbarsManager1.Tools("Extract Document").SharedProps.Enabled = bFlag
+    Private Sub CtlDocTrainingExBarCtrl1_ActivateExtractDocument(ByVal bEnable As Boolean) Handles CtlDocTrainingExBarCtrl1.ActivateExtractDocument
+        UltraToolbarsManager1.Tools("Extract Document").SharedProps.Enabled = bEnable
     End Sub
 
     Private Sub CtlDocTrainingExBarCtrl1_OnProjectChanged() Handles CtlDocTrainingExBarCtrl1.OnProjectChanged

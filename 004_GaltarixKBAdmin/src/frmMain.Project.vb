@@ -163,13 +163,13 @@ Partial Public Class frmMain
 
 	Private Sub UpdateRecentProjectMenu()
         Dim i As Integer
-        Dim Name, Prefix As String
+        Dim Name, sProject As String
         For i = 0 To 9
-            Prefix = m_RecentProjects(i)
+            sProject = m_RecentProjects(i)
             Name = "RecentProj" & i.ToString
-            If Len(Prefix) > 0 Then
+            If Len(sProject) > 0 Then
                 Me.UltraToolbarsManager1.Tools(Name).SharedProps.Visible = True
-                Me.UltraToolbarsManager1.Tools(Name).SharedProps.Caption = m_RecProjMenuPrefix(i) & Prefix
+                Me.UltraToolbarsManager1.Tools(Name).SharedProps.Caption = m_RecProjMenuPrefix(i) & sProject
             Else
                 Me.UltraToolbarsManager1.Tools(Name).SharedProps.Visible = False
             End If
@@ -185,13 +185,13 @@ Partial Public Class frmMain
 
 	Private Sub SaveRecentProjects()
         Dim lIndex As Integer
-        Dim sKey As String
+        Dim sProject As String
         For lIndex = 0 To 9
-            sKey = m_RecentProjects(lIndex)
-            If Len(sKey) > 0 Then  'add new entries
+            sProject = m_RecentProjects(lIndex)
+            If Len(sProject) > 0 Then  'add new entries
                 SaveUserSettings("SOFTWARE\Galtarix\Transformation\4.0\KBAdmin", _
                     "Settings", _
-                    "RecentProject" & lIndex, sKey)
+                    "RecentProject" & lIndex, sProject)
             Else  'clean unused entries from the registry
                 Try
                     ' The default "-1" tells a missing registry value apart from a stored one.
@@ -312,11 +312,11 @@ Partial Public Class frmMain
     Private Function TryLock(ByVal ProjFilename As String) As Boolean
         ' Lock file name: "<Project file name>.lck" 
 
-        Dim sFileinfo As New System.IO.FileInfo(ProjFilename)
-        Dim sShortName As String = sFileinfo.Name
+        Dim oFileInfo As New System.IO.FileInfo(ProjFilename)
+        Dim sShortName As String = oFileInfo.Name
         ' Example: C:\kb\Invoices.fpr gives the lock file C:\kb\Invoices.lck.
-        Dim sLockName As String = sFileinfo.DirectoryName & _
-            "\" & sShortName.Substring(0, sShortName.Length - sFileinfo.Extension.Length) & _
+        Dim sLockName As String = oFileInfo.DirectoryName & _
+            "\" & sShortName.Substring(0, sShortName.Length - oFileInfo.Extension.Length) & _
             ".lck"
 
         Try

@@ -144,15 +144,15 @@ Partial Public Class frmMain
         ' A missing document ends the method without any message.
         If oXDoc Is Nothing Then Exit Sub
 
-        Dim MsgBoxResult As DialogResult
+        Dim Answer As DialogResult
 
         ' Only online learning asks before a document is trained again. Auto-learning adds it
         ' without asking.
         If eDocSource = eDocumentSource.OnlineLearning AndAlso Me.CtlDocTrainingExBarCtrl1.IsCurrentDocTrained Then
 
-            MsgBoxResult = MessageBox.Show(m_oResMgr.GetString("InfoDocumentAlreadyTrained"), _
+            Answer = MessageBox.Show(m_oResMgr.GetString("InfoDocumentAlreadyTrained"), _
                                 MsgBoxTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
-            If MsgBoxResult <> Windows.Forms.DialogResult.Yes Then _
+            If Answer <> Windows.Forms.DialogResult.Yes Then _
                 Exit Sub
         End If
 
@@ -177,10 +177,10 @@ Partial Public Class frmMain
             ' bCancel is only written in this branch. On every other path it keeps the value the
             ' caller passed in.
             bCancel = False
-            MsgBoxResult = MessageBox.Show(sMsg, MsgBoxTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Information)
-            If MsgBoxResult = Windows.Forms.DialogResult.No Then
+            Answer = MessageBox.Show(sMsg, MsgBoxTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Information)
+            If Answer = Windows.Forms.DialogResult.No Then
                 Exit Sub
-            ElseIf MsgBoxResult = Windows.Forms.DialogResult.Cancel Then
+            ElseIf Answer = Windows.Forms.DialogResult.Cancel Then
                 bCancel = True
                 Exit Sub
             End If
@@ -662,15 +662,15 @@ Partial Public Class frmMain
     Private Sub CtlDocEditor1_XDocChanged(ByRef bSaveChanges As Boolean) Handles CtlDocEditor1.XDocChanged
 
 
-        Dim MsgBoxResult As DialogResult
+        Dim Answer As DialogResult
 
         Dim sMessageText As String
         sMessageText = m_oResMgr.GetString("SaveChangesToDocument?")
-        MsgBoxResult = MessageBox.Show(sMessageText, _
+        Answer = MessageBox.Show(sMessageText, _
                                         MsgBoxTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         ' bSaveChanges is only set on Yes. On No it keeps the caller's value.
-        If MsgBoxResult = Windows.Forms.DialogResult.Yes Then
+        If Answer = Windows.Forms.DialogResult.Yes Then
             bSaveChanges = True
 
         End If

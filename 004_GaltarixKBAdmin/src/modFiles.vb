@@ -20,22 +20,22 @@ Module modFiles
         End If
         Dim di As New System.IO.DirectoryInfo(path)
 
-        Dim fra As System.IO.FileInfo
-        Dim fir As System.IO.FileInfo()
-        Dim diT As System.IO.DirectoryInfo
+        Dim oFile As System.IO.FileInfo
+        Dim oFiles As System.IO.FileInfo()
+        Dim oSubDir As System.IO.DirectoryInfo
         Dim dirList As System.IO.DirectoryInfo() = di.GetDirectories
 
         ' delete all sub-folders
-        For Each diT In dirList
+        For Each oSubDir In dirList
             ' Subfolders are always removed, whatever the caller passed.
-            DeleteFolderRecursive(diT.FullName, True)
-        Next diT
+            DeleteFolderRecursive(oSubDir.FullName, True)
+        Next oSubDir
 
         ' delete all files
-        fir = di.GetFiles
-        For Each fra In fir
-            fra.Delete()
-        Next fra
+        oFiles = di.GetFiles
+        For Each oFile In oFiles
+            oFile.Delete()
+        Next oFile
 
         If DeleteBaseFolder = True Then
             ' This succeeds only because everything inside has already been deleted.
