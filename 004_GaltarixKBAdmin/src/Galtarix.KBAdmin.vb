@@ -137,7 +137,6 @@ Partial Public Class frmMain
 
     Private Sub frmMain_SystemColorsChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
        Handles Me.SystemColorsChanged
-        Dim col As System.Drawing.Color = BIG_LABEL_COL_BG_1
         RefreshColors()
         Splitter1.BackColor = SPLITTER_BACK_COLOR
         Panel_Right.BackColor = SPLITTER_BACK_COLOR
@@ -145,7 +144,6 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Dim col As System.Drawing.Color = BIG_LABEL_COL_BG_1
         Dim iWidth As Integer = 0
 
         RefreshColors()  ' Colors for Backfour of labels

@@ -36,10 +36,8 @@ Public Class clsReferenceSettings
         ' RefPath table.
         For index As Integer = 0 To ds.RefPath.Count - 1 Step 1
             Dim dr As dsReferenceSettings.RefPathRow = ds.RefPath(index)
-            Dim sVal As String
             If Not dr.IsPathNull Then
-                sVal = dr.Path
-                m_LastRefFolder.Add(sVal)
+                m_LastRefFolder.Add(dr.Path)
             End If
         Next
         m_bIsInitialized = True
@@ -127,7 +125,7 @@ Public Class clsReferenceSettings
         m_FieldItems.Clear()
         For index As Integer = 0 To oTrainClass.Fields.Count - 1 Step 1
             Dim item As New clsRefFieldItem
-            item.Name = oTrainClass.Fields(CObj(index)).Name
+            item.Name = oTrainClass.Fields(index).Name
             item.UseForCompare = oPrevious.Exists(Function(o) o.Name = item.Name AndAlso o.UseForCompare)
             m_FieldItems.Add(item)
         Next

@@ -117,7 +117,7 @@ Partial Public Class frmMain
     Private Sub AddTrainDocToTrainingSet(ByVal oTrainDoc As Galtarix.Mailroom.NewSamples.TrainDoc, _
                                         ByRef bCancel As Boolean)
 
-        Dim oXDoc As New Cascade.XDoc.CscXDocument
+        Dim oXDoc As Cascade.XDoc.CscXDocument
         oXDoc = Me.CtlDocEditor1.XDocument
 
         ' When the user presses the "add current document to training set" button,
