@@ -603,7 +603,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub InternalShowHelp()
-        Galtarix.Licensing.modHelp.ShowHelp(0, 1, Assembly.GetExecutingAssembly, _
+        Galtarix.Licensing.modHelp.ShowHelp(0, lCONTEXTID, Assembly.GetExecutingAssembly, _
             MsgBoxTitle, PrivateFolder)
     End Sub
 
