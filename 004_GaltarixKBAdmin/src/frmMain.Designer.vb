@@ -18,9 +18,9 @@ Partial Public Class frmMain
 
 #Region " Vom Komponenten-Designer generierter Code "
 
-    'Hinweis: Die folgende Prozedur ist fÃ¼r den Windows Form-Designer erforderlich.
-    'Das Bearbeiten ist mit dem Windows Form-Designer mÃ¶glich.
-    'Das Bearbeiten mit dem Code-Editor ist nicht mÃ¶glich.
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim OptionSet1 As Infragistics.Win.UltraWinToolbars.OptionSet = New Infragistics.Win.UltraWinToolbars.OptionSet("DisplayMode")
