@@ -13,8 +13,8 @@ Public Class ctlDocTrainingExBarCtrl
     Event OnRefreshDocuments()
     Event OnDeleteSamples()
     Event OnEditDocument(ByVal oXDC As Galtarix.Cascade.XDoc.CscXDocument, ByRef EditResult As Galtarix.ProjectExtension.dlgEditDocument.eEditResult, ByVal bAllowDelete As Boolean)
-    Event ActivateAddToTrainFolder(ByVal bFlag As Boolean)
-    Event ActivateExtractDocument(ByVal bFlag As Boolean)
+    Event ActivateAddToTrainFolder(ByVal bEnable As Boolean)
+    Event ActivateExtractDocument(ByVal bEnable As Boolean)
     Event OnSetStatusInfo(ByVal sInfo As String)
     Event OnProjectChanged()
     Event CurrentDocumentChanged(ByVal iIndex As Integer, ByVal bPrevEnabled As Boolean, ByVal bNextEnabled As Boolean) Implements Galtarix.ProjectExtension.IDocFolder.CurrentDocumentChanged
