@@ -453,6 +453,7 @@ Public Class ctlKnowledgeBaseDef
         Dim sStatus As String
         Dim astrCheckedNames() As String
         Dim oLVI As System.Windows.Forms.ListViewItem
+        Dim oSorter As System.Collections.IComparer
 
         m_AmountKBCount = 0
         m_IvDateKBCount = 0
@@ -461,10 +462,13 @@ Public Class ctlKnowledgeBaseDef
         ' Initialize the list because it will be filled in the next few lines
         lviewKnowledgeBases.Items.Clear()
 
-        ' Initialize a sort criterium if needed
-        If lviewKnowledgeBases.ListViewItemSorter Is Nothing Then
-            lviewKnowledgeBases.ListViewItemSorter = New ctlKnowledgeBaseDef.ListViewItemComparer(0)
+        ' Initialize a sort criterium if needed. The sorter is taken off while the rows are filled,
+        ' so that no half-filled row is compared, and set again at the end, which sorts the list.
+        oSorter = lviewKnowledgeBases.ListViewItemSorter
+        If oSorter Is Nothing Then
+            oSorter = New ctlKnowledgeBaseDef.ListViewItemComparer(0)
         End If
+        lviewKnowledgeBases.ListViewItemSorter = Nothing
 
         ' The missing folder is reported, and creation is still tried. A creation failure is
         ' ignored, and the second Exists check then skips listing.
@@ -594,6 +598,7 @@ Public Class ctlKnowledgeBaseDef
                 Next
             Next
         End If
+        lviewKnowledgeBases.ListViewItemSorter = oSorter
         m_oKBExBar.UpdateKBFolders(m_AmountKBCount, m_IvDateKBCount, m_OrderKBCount)
     End Sub
 

@@ -162,4 +162,22 @@ Partial Public Class KBAdminProjectTests
         CloseUnsaved(frm)
     End Sub
 
+    <Fact>
+    Public Sub ListSortedByCreatedKeepsEveryKnowledgeBaseInThatOrderWhenOneIsCreated()
+        WriteKnowledgeBases()
+        Dim asOldestFirst As String() = {"broken.kbi", "orders.kbo", "dates.kbi", "amounts.kba"}
+        For i As Integer = 0 To 3
+            File.SetLastWriteTime(Path.Combine(m_sDir, "KnowledgeBases", asOldestFirst(i)), New DateTime(2020, 1, 1).AddDays(i))
+        Next
+        Dim frm As frmMain = OpenWindow(WriteKnowledgeBaseProject())
+        GetType(ListView).GetMethod("OnColumnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(KnowledgeBaseList(frm), {New ColumnClickEventArgs(2)})
+
+        Using oBoxes As New ModalBoxes(Function(f) ModalBoxes.Type(f, "prices"))
+            CType(frm.Controls.Find("CtlKnowledgeBaseDef1", True)(0), ctlKnowledgeBaseDef).CreateKnowledgeBase()
+        End Using
+        Assert.Equal(asOldestFirst.Concat({"prices.kba"}), KnowledgeBaseList(frm).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+        Assert.Equal({"0", "Amounts"}, {3, 4}.Select(Function(c) Row(frm, "prices.kba").SubItems(c).Text))
+        CloseUnsaved(frm)
+    End Sub
+
 End Class
